@@ -3,8 +3,6 @@
 ' There is no MIDI hardware here: the one input device reads raw MIDI bytes from the file or FIFO
 ' named by the environment variable MIDI_IN_FILE, parses them (status bytes, running status, one
 ' or two data bytes) into channel messages and raises ChannelMessageReceived on its own thread.
-Imports System.IO
-Imports System.Threading
 
 Public Enum ChannelCommand
     NoteOff = &H80
@@ -20,6 +18,7 @@ End Enum
 ''' Controller numbers of a control change message (Data1).
 ''' </summary>
 Public Enum ControllerType
+    Volume = 7
     HoldPedal1 = 64
     AllSoundOff = 120
 End Enum
@@ -112,19 +111,28 @@ Public NotInheritable Class InputDevice
     End Sub
 
     ''' <summary>
-    ''' Reads the file from its start (a FIFO from what is written next) on a new thread, and
-    ''' keeps waiting for more bytes until StopRecording.
+    ''' Hands the bytes of the file or FIFO to this device until StopRecording. Like a MIDI port,
+    ''' the file has one reader for all the devices, started by the first StartRecording: it
+    ''' reads the file from its start (a FIFO from what is written next) and keeps waiting for
+    ''' more bytes; bytes that come while no device records are dropped.
     ''' </summary>
     Public Sub StartRecording()
         If m_closed Then Throw New ObjectDisposedException("InputDevice")
-        If m_reader IsNot Nothing Then Return
-        m_reader = New Thread(AddressOf ReadLoop)
-        m_reader.IsBackground = True
-        m_reader.Start(m_reader)
+        SyncLock s_recording
+            If Not s_recording.Contains(Me) Then s_recording.Add(Me)
+            If s_path <> m_path Then
+                s_path = m_path
+                Dim reader As New Thread(AddressOf ReadLoop)
+                reader.IsBackground = True
+                reader.Start(m_path)
+            End If
+        End SyncLock
     End Sub
 
     Public Sub StopRecording()
-        m_reader = Nothing
+        SyncLock s_recording
+            s_recording.Remove(Me)
+        End SyncLock
     End Sub
 
     ''' <summary>
@@ -143,18 +151,28 @@ Public NotInheritable Class InputDevice
         m_closed = True
     End Sub
 
-    Private Sub ReadLoop(ByVal self As Object)
+    ''' <summary>
+    ''' Reads the file while the devices name it. A read blocked on a FIFO cannot be ended, so
+    ''' a reader per device would take bytes meant for the next one.
+    ''' </summary>
+    Private Shared Sub ReadLoop(ByVal path As Object)
         Try
             ' ReadWrite opens a FIFO without waiting for a writer, and keeps it from ending when
             ' a writer closes.
-            Using input As New FileStream(m_path, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
+            Using input As New FileStream(CStr(path), FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
                 Dim buffer(255) As Byte
-                Do While m_reader Is self
+                Do
                     Dim n As Integer = input.Read(buffer, 0, buffer.Length)
                     If n = 0 Then Thread.Sleep(10)
-                    For i As Integer = 0 To n - 1
-                        If m_reader IsNot self Then Exit Do
-                        Parse(buffer(i))
+                    Dim devices As InputDevice()
+                    SyncLock s_recording
+                        If CStr(path) <> s_path Then Exit Do
+                        devices = s_recording.ToArray()
+                    End SyncLock
+                    For Each device As InputDevice In devices
+                        For i As Integer = 0 To n - 1
+                            device.Parse(buffer(i))
+                        Next
                     Next
                 Loop
             End Using
@@ -194,8 +212,9 @@ Public NotInheritable Class InputDevice
         If message IsNot Nothing Then RaiseEvent ChannelMessageReceived(Me, New ChannelMessageEventArgs(message))
     End Sub
 
+    Private Shared s_recording As New List(Of InputDevice)
+    Private Shared s_path As String
     Private m_path As String
-    Private m_reader As Thread
     Private m_closed As Boolean
     Private m_status As Integer
     Private m_count As Integer
