@@ -5,8 +5,8 @@ Public Class Data_Array
     Friend MaxLength As Integer = 3600000
     Dim Values(-1) As Single
     ' Gestione della selezioana rettangolare
-    Friend SelectionStart As Integer
-    Friend SelectionEnd As Integer
+    Friend SelectionStart As Integer = -1
+    Friend SelectionEnd As Integer = -1
 
     Friend Sub Clear()
         ReDim Values(-1)
@@ -94,12 +94,11 @@ Public Class Data_Array
     ' =================================================
     Friend Sub DeleteInterval(ByVal StartIndex As Integer, ByVal EndIndex As Integer)
         ' The copy runs downward so that each sample is read before the shifted copy overwrites
-        ' it.
+        ' it. The head now ends at EndIndex, so the first EndIndex - StartIndex samples go.
         For n As Integer = StartIndex To 0 Step -1
             Values(n + EndIndex - StartIndex) = Values(n)
         Next
-        ReDim Preserve Values(Length - (EndIndex - StartIndex) - 1)
-        Length -= EndIndex - StartIndex
+        RemoveFirstItemsFromArray(EndIndex - StartIndex)
     End Sub
 
     ' =================================================

@@ -9,7 +9,7 @@ Partial Public Class Form1
 
 #End Region
 
-  Private Sub Timer2_Tick(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub Timer2_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer2.Tick
     InertialMovement()
   End Sub
 
@@ -22,7 +22,7 @@ Partial Public Class Form1
 
 
   ' ChangeAppsType methods change application type of input and output applications
-  Private Sub BtnInputApps_ClickButtonArea(ByVal Sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub BtnInputApps_ClickButtonArea(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles BtnInputApps.ClickButtonArea
     ' The form stays disabled while the run is stopped and the helper applications are switched.
     ' Flush handles queued messages before input is enabled again.
     Me.Enabled = False
@@ -35,7 +35,7 @@ Partial Public Class Form1
     SendKeys.Flush()
     Me.Enabled = True
   End Sub
-  Private Sub btn_OutputApps_ClickButtonArea(ByVal Sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub btn_OutputApps_ClickButtonArea(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles btn_OutputApps.ClickButtonArea
     OutputAppsType += 1
     OpenCloseInOutApplications()
   End Sub
@@ -97,7 +97,7 @@ Partial Public Class Form1
   End Sub
 
   ' GroupBox_Click collapses and expands panel if clicked on the header area
-  Private Sub GroupBox_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub GroupBox_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupBox1.Click, GroupBox2.Click, GroupBox3.Click, GroupBox4.Click, GroupBox5.Click, GroupBox6.Click, GroupBox7.Click
     Dim gbox As GroupBox = CType(sender, GroupBox)
     ' Only clicks within the top 20 pixels of the panel count as header clicks.
     If gbox.PointToClient(MousePosition).Y > 20 Then Exit Sub   ' Do nothing if click is not on header
@@ -186,7 +186,7 @@ Partial Public Class Form1
 
   ' GroupBoxes_Paint draws a small vertical gradient for panel backgrounds,
   ' and collapse/expand symbol.
-  Private Sub GroupBoxes_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+  Private Sub GroupBoxes_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles GroupBox1.Paint, GroupBox2.Paint, GroupBox3.Paint, GroupBox4.Paint, GroupBox5.Paint, GroupBox6.Paint, GroupBox7.Paint
     Dim gbox As GroupBox = CType(sender, GroupBox)
     Dim linearRect As Rectangle = New Rectangle(0, 0, gbox.Width, gbox.Height)
     ' A zero-sized rectangle is rejected by LinearGradientBrush, so painting stops before the

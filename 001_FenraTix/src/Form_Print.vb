@@ -73,7 +73,8 @@ Public Class Form_Print
         CreateFormImage(OwnerForm)
         PrintPreviewDialog1.Document = PrintDocument1
         PrintPreviewDialog1.WindowState = FormWindowState.Maximized
-        PrintPreviewDialog1.Controls(1).Visible = False
+        ' Only the page is shown: the toolbar is hidden (its index differs between .NET and Mono).
+        For Each c As Control In PrintPreviewDialog1.Controls : c.Visible = TypeOf c Is PrintPreviewControl : Next
         PrintPreviewDialog1.ShowDialog()
         Me.Close()
     End Sub
@@ -131,7 +132,23 @@ Public Class Form_Print
         ' frm.Size is the outer size, so the snapshot includes the title bar and border.
         GetFormImage = New Bitmap(Size.Width, Size.Height)
         frm.DrawToBitmap(GetFormImage, New Rectangle(0, 0, Size.Width, Size.Height))
+        ' Mono's DrawToBitmap draws the form alone, so its controls are drawn over it.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then DrawControls(frm, frm, GetFormImage)
     End Function
+
+    Private Sub DrawControls(ByVal frm As Form, ByVal parent As Control, ByVal bmp As Bitmap)
+        ' Back to front, each at its place on the screen relative to the form.
+        For i As Integer = parent.Controls.Count - 1 To 0 Step -1
+            Dim c As Control = parent.Controls(i)
+            If Not c.Visible Or c.Width < 1 Or c.Height < 1 Then Continue For
+            Using part As New Bitmap(c.Width, c.Height), g As Graphics = Graphics.FromImage(bmp)
+                c.DrawToBitmap(part, New Rectangle(0, 0, c.Width, c.Height))
+                Dim p As Point = c.PointToScreen(Point.Empty)
+                g.DrawImage(part, p.X - frm.Left, p.Y - frm.Top)
+            End Using
+            DrawControls(frm, c, bmp)
+        Next
+    End Sub
 
     Private Function GetImage(ByVal rtb As RichTextBox) As Bitmap
         Dim Size As Size

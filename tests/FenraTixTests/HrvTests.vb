@@ -1,0 +1,88 @@
+Imports FenraTix.Program
+
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' F14 HRV window, F15 frequency domain, and the spectral analysis of ArrayRR behind them.
+''' </summary>
+Public Class HrvTests
+
+    ''' <summary>
+    ''' Fills ArrayRR with beats whose RR (ms) is 800 + lf * sin(2 pi 0.1 t) + hf * sin(2 pi 0.25 t).
+    ''' </summary>
+    Private Shared Sub FillRR(ByVal count As Integer, ByVal lf As Double, ByVal hf As Double)
+        ArrayRR = New FenraTix.RR_Array
+        MinBpmScale = 60
+        MaxBpmScale = 100
+        Dim t As Double = 0
+        For i As Integer = 1 To count
+            Dim v As Single = CSng(800 + lf * Math.Sin(2 * Math.PI * 0.1 * t) + hf * Math.Sin(2 * Math.PI * 0.25 * t))
+            ArrayRR.AddValue(v, i * 400)
+            t += v / 1000
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Analysis_FindsKnownLfAndHfContent()
+        ' 30 ms at 0.1 Hz is 450 ms^2, 20 ms at 0.25 Hz is 200 ms^2; linear resampling of
+        ' beats ~0.8 s apart takes about a fifth off the HF power.
+        FillRR(300, 30, 20)
+        UpdateFrequencyDomain()
+        Assert.InRange(LFpeak, 0.095F, 0.105F)
+        Assert.InRange(HFpeak, 0.245F, 0.255F)
+        Assert.InRange(LFpower, 400.0F, 480.0F)
+        Assert.InRange(HFpower, 140.0F, 210.0F)
+        Assert.InRange(LFHFratio, 2.0F, 3.2F)
+        Assert.Equal(Math.Log(LFpower), LFlog, 3)
+        Assert.Equal(Math.Log(HFpower), HFlog, 3)
+        Assert.True(VLFpower < LFpower / 50)
+
+        ' Only HF content: the ratio turns over
+        FillRR(300, 0, 30)
+        UpdateFrequencyDomain()
+        Assert.True(LFHFratio < 0.1F)
+    End Sub
+
+    <Fact>
+    Public Sub Analysis_TooFewIntervals_InvalidData()
+        FillRR(300, 30, 20)
+        UpdateFrequencyDomain()
+        FillRR(5, 30, 20)
+        UpdateFrequencyDomain()
+        Assert.Equal(0.0F, LFpower)
+        Assert.Equal(0.0F, HFlog)
+        Assert.Equal("Invalid data", New FenraTix.SNS_PSNS_Balance().GetResults())
+        ArrayRR = New FenraTix.RR_Array
+        UpdateFrequencyDomain()
+        Assert.Equal(0.0F, LFHFratio)
+    End Sub
+
+    <Fact>
+    Public Sub F14_HrvWindow_ShowsPoincareAndBalance()
+        FillRR(300, 30, 20)
+        Using f As New FenraTix.Form2
+            f.Show()
+            f.UpdateGraphs()
+            Application.DoEvents()
+            Assert.Contains("SD1", f.lbl_Poincare.Text)
+            Assert.Contains("PNN50", f.lbl_Poincare.Text)
+            Assert.Contains("LF  log   " & LFlog.ToString("0.00", GCI), f.lbl_Balance.Text)
+            Assert.NotNull(f.pbox_Poincare.Image)
+            Assert.NotNull(f.pbox_Balance.Image)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F15_FrequencyDomainWindow_ShowsSpectrumAndValues()
+        FillRR(300, 30, 20)
+        Using f As New FenraTix.Form3
+            f.Show()
+            f.UpdateGraph()
+            Application.DoEvents()
+            Assert.Contains("LF  peak  0.10", f.lbl_Values.Text)
+            Assert.Contains("HF  peak  0.25", f.lbl_Values.Text)
+            Assert.NotNull(f.pbox_Spectrum.Image)
+        End Using
+    End Sub
+
+End Class
