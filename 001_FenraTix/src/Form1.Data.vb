@@ -50,13 +50,22 @@ Partial Public Class Form1
     End Sub
 
     Private Sub btn_SaveImage_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_SaveImage.Click
+        Dim path As String
         Using dlg As New SaveFileDialog With {.Filter = "PNG image (*.png)|*.png"}
-            If dlg.ShowDialog(Me) = DialogResult.OK Then SaveImage(dlg.FileName)
+            If dlg.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            path = dlg.FileName
         End Using
+        ' The dialog leaves the screen before the window is taken from it.
+        Application.DoEvents()
+        SaveImage(path)
     End Sub
 
+    ''' <summary>
+    ''' Shows the print window; its Load takes the form to print from Owner.
+    ''' </summary>
     Private Sub btn_Print_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_Print.Click
-        ShowPrint()
+        Dim frm As New Form_Print
+        frm.Show(Me)
     End Sub
 
     Private Sub btn_Help_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_Help.Click
@@ -148,24 +157,16 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Saves this window, as shown on the screen, as a PNG image. (DrawToBitmap leaves out the
-    ''' controls under Mono.)
+    ''' Saves the inside of this window, as shown on the screen, as a PNG image. (DrawToBitmap
+    ''' leaves out the controls under Mono.)
     ''' </summary>
     Friend Sub SaveImage(ByVal path As String)
         Refresh()
-        Using bmp As New Bitmap(Width, Height), g As Graphics = Graphics.FromImage(bmp)
-            g.CopyFromScreen(Location, Point.Empty, Size)
+        Using bmp As New Bitmap(ClientSize.Width, ClientSize.Height), g As Graphics = Graphics.FromImage(bmp)
+            g.CopyFromScreen(PointToScreen(Point.Empty), Point.Empty, ClientSize)
             bmp.Save(path, Imaging.ImageFormat.Png)
         End Using
     End Sub
-
-    ''' <summary>
-    ''' Shows the print window; its Load takes the snapshot's form from Owner.
-    ''' </summary>
-    Friend Function ShowPrint() As Form_Print
-        ShowPrint = New Form_Print
-        ShowPrint.Show(Me)
-    End Function
 
     ' ----------------------------------------------------------
     '                     User ID and data
@@ -182,7 +183,7 @@ Partial Public Class Form1
     Private Sub txt_UserID_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txt_UserID.KeyDown
         If e.KeyCode <> Keys.Enter Then Exit Sub
         e.SuppressKeyPress = True
-        ActiveControl = Nothing
+        SelectNextControl(txt_UserID, True, True, True, True)
     End Sub
 
     Private Sub btn_EditUserData_ClickButtonArea(ByVal Sender As Object, ByVal e As EventArgs) Handles btn_EditUserData.ClickButtonArea

@@ -1,0 +1,164 @@
+Imports FenraTix
+Imports FenraTix.Program
+
+''' <summary>
+''' F10 to F13 and F16 to F18 through Form1: data file, RR file, image, print, user ID and data,
+''' annotations, help.
+''' </summary>
+Public Class DataTests
+    Implements IDisposable
+
+    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "DataTests")
+    Private Form As Form1
+
+    Public Sub New()
+        Directory.CreateDirectory(Dir)
+        IniFileName = Path.Combine(Dir, "DataTests.ini")
+        File.WriteAllLines(IniFileName, {"InputAppsType=3", "SlotSigOut=-1"})
+        Running = False
+        Form = FenraTix.My.MyProject.Forms.Form1
+        Form.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Form.Close()
+    End Sub
+
+    ''' <summary> n samples with a beat every 400 (800 ms), and its RR list. </summary>
+    Private Sub Record(ByVal n As Integer)
+        ArrayPulses = New Data_Array
+        For i As Integer = 0 To n - 1
+            ArrayPulses.AddValue(If(i Mod 400 < 20, 900.5F, 400))
+        Next
+        Form.FindBeats()
+    End Sub
+
+    Private Shared Function Samples() As Single()
+        Return Enumerable.Range(0, ArrayPulses.Length).Select(Function(i) ArrayPulses.GetValue(i)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub F10_SaveLoadData_RoundTrip_MalformedFileRefused()
+        Dim file1 As String = Path.Combine(Dir, "rec.txt")
+        Record(4000)
+        Form.txt_UserID.Text = "ID-7"
+        Form.SetUserData("Nome: Anna" & vbCrLf & " Testo libero" & vbCrLf & "ok")
+        Form.txt_UserText.Text = "first" & vbCrLf & "second"
+        Form.SaveData(file1)
+        Dim saved() As Single = Samples()
+
+        Record(1200)
+        Form.txt_UserID.Text = ""
+        Form.txt_UserText.Text = ""
+        Form.UserData = ""
+        Form.btn_Run.Checked = True
+        Form.RunStartStop()
+        Assert.True(Form.LoadData(file1))
+        Assert.False(Running)
+        Assert.Equal(saved, Samples())
+        Assert.Equal("ID-7", Form.txt_UserID.Text)
+        Assert.Equal("Nome: Anna" & vbCrLf & " Testo libero" & vbCrLf & "ok", Form.UserData)
+        Assert.Equal("first" & vbCrLf & "second", Form.txt_UserText.Text)
+        Assert.Equal(8, ArrayRR.Length)
+        Assert.Equal(800.0F, ArrayRR.Values(0))
+        Assert.Equal(3600, ArrayRR.Indexes(7))
+
+        ' Cut short, a wrong header, a sample that is no number, a missing file: all refused
+        Dim lines() As String = File.ReadAllLines(file1)
+        Dim loaded As Data_Array = ArrayPulses
+        Dim bad As String = Path.Combine(Dir, "bad.txt")
+        For Each content As String() In {lines.Take(lines.Length - 1).ToArray(), lines.Skip(1).ToArray(),
+                                         lines.Select(Function(l) If(l = "400", "x", l)).ToArray()}
+            File.WriteAllLines(bad, content)
+            Assert.False(Form.LoadData(bad))
+        Next
+        Assert.False(Form.LoadData(Path.Combine(Dir, "none.txt")))
+        Assert.Same(loaded, ArrayPulses)
+        Assert.Equal(saved, Samples())
+        Assert.Equal("ID-7", Form.txt_UserID.Text)
+        Assert.Equal(8, ArrayRR.Length)
+    End Sub
+
+    <Fact>
+    Public Sub F11_SaveRRfile_IntervalsInMsOneALine()
+        Record(1700)
+        Dim file1 As String = Path.Combine(Dir, "rr.txt")
+        Form.SaveRRfile(file1)
+        Assert.Equal({"800", "800", "800"}, File.ReadAllLines(file1))
+    End Sub
+
+    <Fact>
+    Public Sub F12_SaveImage_WindowAsPng()
+        Record(4000)
+        EcgGraph.Update(Form.pbox_GraphEcg)
+        Dim file1 As String = Path.Combine(Dir, "win.png")
+        Form.SaveImage(file1)
+        Using bmp As New Bitmap(file1)
+            Assert.Equal(Form.ClientSize, bmp.Size)
+            Dim colours As New Collections.Generic.HashSet(Of Integer)
+            For x As Integer = 0 To bmp.Width - 1 Step 7
+                For y As Integer = 0 To bmp.Height - 1 Step 7
+                    colours.Add(bmp.GetPixel(x, y).ToArgb())
+                Next
+            Next
+            Assert.True(colours.Count > 20)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F13_Print_OwnedByForm1_PrinterAndPaperKeptInIni()
+        SelectedPaperSize = "A5 Landscape"
+        Form.btn_Print.PerformClick()
+        Application.DoEvents()
+        Dim p As Form_Print = Application.OpenForms.OfType(Of Form_Print)().Single()
+        Assert.Same(Form, p.Owner)
+        Assert.False(Form.Enabled)
+        Assert.Equal("A5 Landscape", p.Controls.Find("cmb_PaperSize", True)(0).Text)
+        p.Close()
+        Assert.True(Form.Enabled)
+        Assert.Contains("SelectedPaperSize=A5 Landscape", File.ReadAllLines(IniFileName))
+        Assert.Contains("SelectedPrinter=" & SelectedPrinter, File.ReadAllLines(IniFileName))
+    End Sub
+
+    <Fact>
+    Public Sub F16_ReadBarcode_EditUserData_LinesThatFitNoKeyword()
+        Form.txt_UserID.Text = "old"
+        Form.btn_ReadBarcode.GetType().GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+            Invoke(Form.btn_ReadBarcode, {New MouseEventArgs(MouseButtons.Left, 1, 20, 10, 0)})
+        Assert.Equal("", Form.txt_UserID.Text)
+        Assert.Same(Form.txt_UserID, Form.ActiveControl)
+        Dim enter As New KeyEventArgs(Keys.Enter)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form.txt_UserID, {enter})
+        Assert.True(enter.SuppressKeyPress)
+        Assert.NotSame(Form.txt_UserID, Form.ActiveControl)
+
+        Dim sep As String = "---------------------"
+        ' The template itself, values after keywords, free text after " Testo libero"
+        Assert.Equal("", Form.SetUserData(String.Join(vbCrLf, {sep, "Nome: A", "Cognome: B", "Nascita: 1970", sep, " Testo libero", "any", "Nome again", sep})))
+        ' A line of no keyword, a keyword out of order, text after the last separator
+        Assert.Equal("Peso 70" & vbCrLf & "Nome: C" & vbCrLf & "after" & vbCrLf,
+                     Form.SetUserData(String.Join(vbCrLf, {sep, "Nascita: 1970", "Peso 70", "Nome: C", sep, " Testo libero", sep, "after"})))
+    End Sub
+
+    <Fact>
+    Public Sub F17_UserIDAndAnnotations_KeptInIniOnExit()
+        Form.txt_UserID.Text = "ID=9"
+        Form.txt_UserText.Text = "a = 100%" & vbCrLf & "  b"
+        Save_INI()
+        Form.txt_UserID.Text = ""
+        Form.txt_UserText.Text = ""
+        Load_INI()
+        Assert.Equal("ID=9", Form.txt_UserID.Text)
+        Assert.Equal("a = 100%" & vbCrLf & "  b", Form.txt_UserText.Text)
+    End Sub
+
+    <Fact>
+    Public Sub F18_Help_NamesEachButton()
+        For Each t As String In {Form.btn_LoadData.Text, Form.btn_SaveData.Text, Form.btn_SaveRRfile.Text, Form.btn_SaveImage.Text,
+                                 Form.btn_Print.Text, Form.btn_ReadBarcode.Text, Form.btn_EditUserData.Text}
+            Assert.Contains(t, Form1.HelpText)
+        Next
+    End Sub
+
+End Class
