@@ -1,5 +1,3 @@
-Imports System.Globalization
-
 ''' <summary>
 ''' TextBox that holds a number between MinValue and MaxValue. The Up/Down arrow keys and the mouse wheel
 ''' step it by ArrowsIncrement, a vertical drag with the left button changes it by Increment a pixel.
