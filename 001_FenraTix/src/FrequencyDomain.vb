@@ -27,7 +27,7 @@ Partial Module Program
     ''' <summary>
     ''' Fills the nine values and Spectrum from the intervals of ArrayRR whose bpm lies within
     ''' MinBpmScale..MaxBpmScale, the pairs the Poincare graph keeps. The beat times are the sums
-    ''' of the intervals; the RR series is resampled at 4 Hz by linear interpolation, its linear
+    ''' of the intervals; the RR series is resampled at 4 Hz on a natural cubic spline, its linear
     ''' trend removed, a Hann window applied and its spectrum taken by a direct DFT every
     ''' SpectrumStep Hz. Fewer than 25 s of intervals (one cycle at 0.04 Hz) leave all values 0.
     ''' </summary>
@@ -51,16 +51,34 @@ Partial Module Program
         Next
         If times.Count < 2 OrElse times(times.Count - 1) - times(0) < 25 Then Return
 
+        ' Natural cubic spline through the beats: its second derivatives y2, by the tridiagonal
+        ' sweep (u holds the forward pass).
+        Dim last As Integer = times.Count - 1
+        Dim y2(last), u(last) As Double
+        For i As Integer = 1 To last - 1
+            Dim sig As Double = (times(i) - times(i - 1)) / (times(i + 1) - times(i - 1))
+            Dim p As Double = sig * y2(i - 1) + 2
+            y2(i) = (sig - 1) / p
+            u(i) = (rr(i + 1) - rr(i)) / (times(i + 1) - times(i)) - (rr(i) - rr(i - 1)) / (times(i) - times(i - 1))
+            u(i) = (6 * u(i) / (times(i + 1) - times(i - 1)) - sig * u(i - 1)) / p
+        Next
+        For i As Integer = last - 1 To 0 Step -1
+            y2(i) = y2(i) * y2(i + 1) + u(i)
+        Next
+
         ' Evenly resampled series
-        Dim n As Integer = CInt(Math.Floor((times(times.Count - 1) - times(0)) * ResampleHz)) + 1
+        Dim n As Integer = CInt(Math.Floor((times(last) - times(0)) * ResampleHz)) + 1
         Dim x(n - 1) As Double
         Dim j As Integer = 0
         For k As Integer = 0 To n - 1
             Dim tk As Double = times(0) + k / ResampleHz
-            While j < times.Count - 2 AndAlso times(j + 1) < tk
+            While j < last - 1 AndAlso times(j + 1) < tk
                 j += 1
             End While
-            x(k) = rr(j) + (rr(j + 1) - rr(j)) * (tk - times(j)) / (times(j + 1) - times(j))
+            Dim h As Double = times(j + 1) - times(j)
+            Dim wa As Double = (times(j + 1) - tk) / h
+            Dim wb As Double = 1 - wa
+            x(k) = wa * rr(j) + wb * rr(j + 1) + ((wa * wa * wa - wa) * y2(j) + (wb * wb * wb - wb) * y2(j + 1)) * h * h / 6
         Next
 
         ' Least squares line a + b * k, removed; Hann window

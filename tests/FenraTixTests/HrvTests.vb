@@ -24,15 +24,14 @@ Public Class HrvTests
 
     <Fact>
     Public Sub Analysis_FindsKnownLfAndHfContent()
-        ' 30 ms at 0.1 Hz is 450 ms^2, 20 ms at 0.25 Hz is 200 ms^2; linear resampling of
-        ' beats ~0.8 s apart takes about a fifth off the HF power.
+        ' 30 ms at 0.1 Hz is 450 ms^2, 20 ms at 0.25 Hz is 200 ms^2, LF/HF 2.25.
         FillRR(300, 30, 20)
         UpdateFrequencyDomain()
         Assert.InRange(LFpeak, 0.095F, 0.105F)
         Assert.InRange(HFpeak, 0.245F, 0.255F)
-        Assert.InRange(LFpower, 400.0F, 480.0F)
-        Assert.InRange(HFpower, 140.0F, 210.0F)
-        Assert.InRange(LFHFratio, 2.0F, 3.2F)
+        Assert.InRange(LFpower, 430.0F, 470.0F)
+        Assert.InRange(HFpower, 185.0F, 215.0F)
+        Assert.InRange(LFHFratio, 2.05F, 2.45F)
         Assert.Equal(Math.Log(LFpower), LFlog, 3)
         Assert.Equal(Math.Log(HFpower), HFlog, 3)
         Assert.True(VLFpower < LFpower / 50)
