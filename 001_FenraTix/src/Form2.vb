@@ -1,7 +1,8 @@
 ''' <summary>
 ''' HRV window: the Poincare graph and the SNS/PSNS balance of ArrayRR, each with its results,
 ''' redrawn every second while shown. Dragging or turning the wheel over either graph moves or
-''' zooms the bpm range (MinBpmScale..MaxBpmScale) that both graphs use.
+''' zooms the bpm range (MinBpmScale..MaxBpmScale) that both graphs use; a click on a Poincare
+''' point shows its beat in Form1's ECG.
 ''' </summary>
 Public Class Form2
     Inherits System.Windows.Forms.Form
@@ -14,6 +15,7 @@ Public Class Form2
     Friend lbl_Balance As New Label With {.Dock = DockStyle.Fill, .Font = New Font("Lucida Console", 9)}
     Private WithEvents Timer1 As New Timer With {.Interval = 1000, .Enabled = True}
     Private oldX As Integer
+    Private downPoint As Point
 
     Public Sub New()
         Text = "HRV - SNS PSNS"
@@ -63,6 +65,25 @@ Public Class Form2
 
     Private Sub Graphs_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles pbox_Poincare.MouseDown, pbox_Balance.MouseDown
         oldX = e.X
+        downPoint = e.Location
+    End Sub
+
+    ''' <summary>
+    ''' A left click that did not drag, on or beside a point of the Poincare graph, shows that
+    ''' point's beat in the middle of Form1's ECG; away from every point it changes nothing.
+    ''' </summary>
+    Private Sub pbox_Poincare_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles pbox_Poincare.MouseClick
+        If e.Button <> MouseButtons.Left Or e.Location <> downPoint Then Return
+        Poincare.ClickX = e.X
+        Poincare.ClickY = e.Y
+        Poincare.ClickDistance = 6
+        Poincare.ClickArrayIndex = -1
+        Poincare.Update(pbox_Poincare, 0)
+        Poincare.ClickX = -1
+        If Poincare.ClickArrayIndex < 0 Then Return
+        DeltaTime = (ArrayPulses.Length - ArrayRR.Indexes(Poincare.ClickArrayIndex)) * 2 - EcgGraph.GetWindowLength_Seconds * 500
+        LimitDeltaTime()
+        RefreshNeeded = True
     End Sub
 
     Private Sub Graphs_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles pbox_Poincare.MouseMove, pbox_Balance.MouseMove

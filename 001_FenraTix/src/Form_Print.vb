@@ -168,6 +168,8 @@ Public Class Form_Print
         ' All sizes below are in the page's units. Example for portrait printing: width 827 gives
         ' w = 787, and a 1000x600 snapshot gives h = 787 * 600 / 1000 = 472.
         Dim b As RectangleF = e.Graphics.VisibleClipBounds
+        ' Mono's printer Graphics has an empty clip: the page then gives the size.
+        If b.IsEmpty Then b = e.PageBounds
         Dim w As Single
         Dim iw As Integer
         Dim h As Integer

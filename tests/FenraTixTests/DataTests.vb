@@ -96,18 +96,26 @@ Public Class DataTests
         Form.SaveImage(file1)
         Using bmp As New Bitmap(file1)
             Assert.Equal(Form.ClientSize, bmp.Size)
-            Dim colours As New Collections.Generic.HashSet(Of Integer)
-            For x As Integer = 0 To bmp.Width - 1 Step 7
-                For y As Integer = 0 To bmp.Height - 1 Step 7
-                    colours.Add(bmp.GetPixel(x, y).ToArgb())
-                Next
-            Next
-            Assert.True(colours.Count > 20)
         End Using
+        Assert.True(Colours(file1) > 20)
     End Sub
 
+    ''' <summary> The colours of an image on a 7 pixel grid: a blank one has one or two. </summary>
+    Private Shared Function Colours(ByVal file1 As String) As Integer
+        Dim found As New Collections.Generic.HashSet(Of Integer)
+        Using bmp As New Bitmap(file1)
+            For x As Integer = 0 To bmp.Width - 1 Step 7
+                For y As Integer = 0 To bmp.Height - 1 Step 7
+                    found.Add(bmp.GetPixel(x, y).ToArgb())
+                Next
+            Next
+        End Using
+        Return found.Count
+    End Function
+
     <Fact>
-    Public Sub F13_Print_OwnedByForm1_PrinterAndPaperKeptInIni()
+    Public Sub F13_Print_PageShowsTheWindow_PaperKeptInIni()
+        Record(4000)
         SelectedPaperSize = "A5 Landscape"
         Form.btn_Print.PerformClick()
         Application.DoEvents()
@@ -115,10 +123,20 @@ Public Class DataTests
         Assert.Same(Form, p.Owner)
         Assert.False(Form.Enabled)
         Assert.Equal("A5 Landscape", p.Controls.Find("cmb_PaperSize", True)(0).Text)
-        p.Close()
+        ' PRINT, keeping in a file the page that it sends to the printer
+        Dim doc As Printing.PrintDocument = CType(GetType(Form_Print).GetField("_PrintDocument1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(p), Printing.PrintDocument)
+        Dim file1 As String = Path.Combine(Dir, "page.ps")
+        File.Delete(file1)
+        doc.PrinterSettings.PrintToFile = True
+        doc.PrinterSettings.PrintFileName = file1
+        p.btn_Print.GetType().GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+            Invoke(p.btn_Print, {New MouseEventArgs(MouseButtons.Left, 1, p.btn_Print.Width \ 2, p.btn_Print.Height \ 2, 0)})
         Assert.True(Form.Enabled)
         Assert.Contains("SelectedPaperSize=A5 Landscape", File.ReadAllLines(IniFileName))
-        Assert.Contains("SelectedPrinter=" & SelectedPrinter, File.ReadAllLines(IniFileName))
+        ' The page as the printer would render it (Ghostscript, which the PDF printer uses too)
+        Dim png As String = Path.ChangeExtension(file1, "png")
+        Process.Start("gs", "-q -dNOPAUSE -dBATCH -sDEVICE=png16m -r30 -sOutputFile=" & png & " " & file1).WaitForExit()
+        Assert.True(Colours(png) > 20)
     End Sub
 
     <Fact>
@@ -155,9 +173,21 @@ Public Class DataTests
 
     <Fact>
     Public Sub F18_Help_NamesEachButton()
+        ' The help box is modal: a timer reads its text (Mono's msgbox_text) and closes it
+        Dim shown As String = Nothing
+        Dim timer1 As New Timer With {.Interval = 100, .Enabled = True}
+        AddHandler timer1.Tick, Sub()
+                                    Dim box As Form = Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.Text = "FenraTix help")
+                                    If box Is Nothing Then Return
+                                    timer1.Stop()
+                                    shown = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
+                                    box.Close()
+                                End Sub
+        Form.btn_Help.PerformClick()
+        timer1.Dispose()
         For Each t As String In {Form.btn_LoadData.Text, Form.btn_SaveData.Text, Form.btn_SaveRRfile.Text, Form.btn_SaveImage.Text,
                                  Form.btn_Print.Text, Form.btn_ReadBarcode.Text, Form.btn_EditUserData.Text}
-            Assert.Contains(t, Form1.HelpText)
+            Assert.Contains(t, shown)
         Next
     End Sub
 

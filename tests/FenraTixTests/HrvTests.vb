@@ -72,6 +72,44 @@ Public Class HrvTests
     End Sub
 
     <Fact>
+    Public Sub PoincareClick_ShowsThatBeatInTheEcg()
+        ' 60 s of 800 ms beats, but one of 600 ms then 1000 ms ending at sample 2600
+        IniFileName = Path.Combine(Path.GetTempPath(), "HrvTests.ini")
+        File.WriteAllLines(IniFileName, {"InputAppsType=3", "SlotSigOut=-1", "MinBpmScale=50", "MaxBpmScale=120"})
+        Running = False
+        DeltaTime = 0
+        Dim f1 As FenraTix.Form1 = FenraTix.My.MyProject.Forms.Form1
+        f1.Show()
+        ArrayPulses = New FenraTix.Data_Array
+        For i As Integer = 0 To 29999
+            Dim beat As Boolean = If(i < 2600, (i + 100) Mod 400 < 20, If(i < 3100, i < 2620, (i - 3100) Mod 400 < 20))
+            ArrayPulses.AddValue(If(beat, 900, 400))
+        Next
+        f1.FindBeats()
+        f1.btn_HRV_Graphs.GetType().GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+            Invoke(f1.btn_HRV_Graphs, {New MouseEventArgs(MouseButtons.Left, 1, f1.btn_HRV_Graphs.Width \ 2, f1.btn_HRV_Graphs.Height \ 2, 0)})
+        Application.DoEvents()
+        Dim pbox As PictureBox = FenraTix.My.MyProject.Forms.Form2.pbox_Poincare
+        Dim w As Integer = pbox.Image.Width - 1, h As Integer = pbox.Image.Height - 1
+        Dim click = Sub(x As Integer, y As Integer)
+                        For Each m As String In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+                            GetType(PictureBox).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(pbox, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+                        Next
+                    End Sub
+
+        ' An empty part of the plot: nothing moves
+        click(w \ 2, h \ 10)
+        Assert.Equal(0.0F, DeltaTime)
+        ' The point RR(i) 600 ms, RR(i+1) 1000 ms, on 500..1200 ms both ways
+        click(CInt(w * 100 / 700), CInt(h - h * 500 / 700))
+        Dim rightMs As Single = ArrayPulses.Length * 2 - DeltaTime
+        Assert.InRange(2600 * 2, rightMs - EcgGraph.GetWindowLength_Seconds * 1000, rightMs)
+        Assert.True(RefreshNeeded)
+        FenraTix.My.MyProject.Forms.Form2.Close()
+        f1.Close()
+    End Sub
+
+    <Fact>
     Public Sub F15_FrequencyDomainWindow_ShowsSpectrumAndValues()
         FillRR(300, 30, 20)
         Using f As New FenraTix.Form3

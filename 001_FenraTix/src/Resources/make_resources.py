@@ -47,7 +47,7 @@ def wav(path, freq, seconds, volume, rate=8000):
 TOOLBAR = {'btn_LoadData': (250, 220, 120), 'btn_SaveData': (120, 170, 240), 'btn_SaveRRfile': (120, 200, 200),
            'btn_SaveImage': (200, 160, 230), 'btn_Run': (110, 200, 110), 'btn_Trigger': (240, 160, 100),
            'btn_Sound': (180, 180, 180), 'btn_Help': (130, 160, 250), 'btn_Print': (210, 210, 210)}
-SOUNDS = {'AlarmL': (400, 0.4), 'AlarmH': (1200, 0.4), 'MonitorBeep': (1000, 0.08), 'LongSound': (600, 1.0)}
+SOUNDS = {'AlarmL': (400, 0.4), 'AlarmH': (1200, 0.4), 'MonitorBeep': (1000, 0.125), 'LongSound': (600, 1.0)}
 # BinaryFormatter form of RectangleF(0, 0, 0, 0): the designers cast these entries to RectangleF.
 RECTANGLEF = ('AAEAAAD/////AQAAAAAAAAAMAgAAAFFTeXN0ZW0uRHJhd2luZywgVmVyc2lvbj00LjAuMC4wLCBDdWx0dXJlPW5ldXRyYWws'
               'IFB1YmxpY0tleVRva2VuPWIwM2Y1ZjdmMTFkNTBhM2EFAQAAABlTeXN0ZW0uRHJhd2luZy5SZWN0YW5nbGVGBAAAAAF4AXkF'
