@@ -129,8 +129,7 @@ Public Class DataTests
         File.Delete(file1)
         doc.PrinterSettings.PrintToFile = True
         doc.PrinterSettings.PrintFileName = file1
-        p.btn_Print.GetType().GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).
-            Invoke(p.btn_Print, {New MouseEventArgs(MouseButtons.Left, 1, p.btn_Print.Width \ 2, p.btn_Print.Height \ 2, 0)})
+        ClickButton(p.btn_Print)
         Assert.True(Form.Enabled)
         Assert.Contains("SelectedPaperSize=A5 Landscape", File.ReadAllLines(IniFileName))
         ' The page as the printer would render it (Ghostscript, which the PDF printer uses too)
@@ -142,12 +141,11 @@ Public Class DataTests
     <Fact>
     Public Sub F16_ReadBarcode_EditUserData_LinesThatFitNoKeyword()
         Form.txt_UserID.Text = "old"
-        Form.btn_ReadBarcode.GetType().GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).
-            Invoke(Form.btn_ReadBarcode, {New MouseEventArgs(MouseButtons.Left, 1, 20, 10, 0)})
+        ClickButton(Form.btn_ReadBarcode)
         Assert.Equal("", Form.txt_UserID.Text)
         Assert.Same(Form.txt_UserID, Form.ActiveControl)
         Dim enter As New KeyEventArgs(Keys.Enter)
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form.txt_UserID, {enter})
+        Invoke(Form.txt_UserID, "OnKeyDown", enter)
         Assert.True(enter.SuppressKeyPress)
         Assert.NotSame(Form.txt_UserID, Form.ActiveControl)
 

@@ -25,14 +25,6 @@ Public Class EditTests
         Form.Close()
     End Sub
 
-    Private Shared Sub Invoke(ByVal target As Object, ByVal method As String, ByVal arg As Object)
-        target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {arg})
-    End Sub
-
-    Private Shared Sub ClickButton(ByVal b As MyButton)
-        Invoke(b, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, b.Width \ 2, b.Height \ 2, 0))
-    End Sub
-
     Private Shared Sub Mouse(ByVal p As PictureBox, ByVal method As String, ByVal x As Integer)
         Invoke(p, method, New MouseEventArgs(MouseButtons.Left, 1, x, 20, 0))
     End Sub

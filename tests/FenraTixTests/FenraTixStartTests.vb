@@ -41,17 +41,9 @@ Public Class FenraTixStartTests
         f.AcquireSamples(samples)
     End Sub
 
-    Private Shared Sub Raise(ByVal c As Control, ByVal method As String, ByVal e As EventArgs)
-        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
-    End Sub
-
     Private Shared Sub ClickHeader(ByVal box As GroupBox)
         Cursor.Position = box.PointToScreen(New Point(40, 8))
-        Raise(box, "OnClick", EventArgs.Empty)
-    End Sub
-
-    Private Shared Sub ClickButton(ByVal b As MyButton)
-        Raise(b, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, b.Width \ 2, b.Height \ 2, 0))
+        Invoke(box, "OnClick", EventArgs.Empty)
     End Sub
 
     <Fact>

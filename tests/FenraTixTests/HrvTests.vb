@@ -86,14 +86,13 @@ Public Class HrvTests
             ArrayPulses.AddValue(If(beat, 900, 400))
         Next
         f1.FindBeats()
-        f1.btn_HRV_Graphs.GetType().GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).
-            Invoke(f1.btn_HRV_Graphs, {New MouseEventArgs(MouseButtons.Left, 1, f1.btn_HRV_Graphs.Width \ 2, f1.btn_HRV_Graphs.Height \ 2, 0)})
+        ClickButton(f1.btn_HRV_Graphs)
         Application.DoEvents()
         Dim pbox As PictureBox = FenraTix.My.MyProject.Forms.Form2.pbox_Poincare
         Dim w As Integer = pbox.Image.Width - 1, h As Integer = pbox.Image.Height - 1
         Dim click = Sub(x As Integer, y As Integer)
                         For Each m As String In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
-                            GetType(PictureBox).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(pbox, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+                            Invoke(pbox, m, New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
                         Next
                     End Sub
 

@@ -1,0 +1,15 @@
+''' <summary>
+''' Raises events as the user's mouse and keys do, through the protected On... methods.
+''' </summary>
+Friend Module Gui
+
+    Friend Sub Invoke(ByVal target As Object, ByVal method As String, ByVal arg As Object)
+        target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {arg})
+    End Sub
+
+    ''' <summary> A left click in the middle of the button. </summary>
+    Friend Sub ClickButton(ByVal b As FenraTix.MyButton)
+        Invoke(b, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, b.Width \ 2, b.Height \ 2, 0))
+    End Sub
+
+End Module
