@@ -125,6 +125,9 @@ Public NotInheritable Class WaveformBuffer
     Public Sub Dispose() Implements IDisposable.Dispose
         Marshal.FreeHGlobal(m_headerPtr)
         Marshal.FreeHGlobal(m_bufferPtr)
+        ' FreeHGlobal does nothing with a zero pointer, so a second Dispose frees nothing twice.
+        m_headerPtr = IntPtr.Zero
+        m_bufferPtr = IntPtr.Zero
     End Sub
 End Class
 

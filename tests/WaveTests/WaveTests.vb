@@ -36,4 +36,12 @@ Public Class WaveTests
         output.Position = 1
         Assert.Throws(Of ArgumentException)(Function() New WaveWriter(output, 1, 8000, 8))
     End Sub
+
+    <Fact>
+    Public Sub BufferDisposedTwiceFreesItsMemoryOnce()
+        ' A second free of the same blocks would abort the process.
+        Dim buffer As New WaveformBuffer(16)
+        buffer.Dispose()
+        buffer.Dispose()
+    End Sub
 End Class
