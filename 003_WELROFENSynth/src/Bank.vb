@@ -51,10 +51,11 @@ Friend NotInheritable Class Bank
                 Throw New FileException("Wrong type of file.")
             End If
 
-            Dim count As Integer = reader.ReadInt32()
+            Dim storedCount As Integer = reader.ReadInt32()
             ' At most the current parameter count is read per program. Parameters beyond the
-            ' stored count are not taken from the file.
-            count = If(count < parameterCount, count, parameterCount)
+            ' stored count are not taken from the file, and stored values beyond the current
+            ' count are skipped.
+            Dim count As Integer = If(storedCount < parameterCount, storedCount, parameterCount)
             Dim progs As New List(Of Program)
 
             ' The file stores no program count, so exactly ProgramCount programs are read,
@@ -64,6 +65,7 @@ Friend NotInheritable Class Bank
                 For j As Integer = 0 To count - 1
                     progs(i)(j) = reader.ReadSingle()
                 Next j
+                reader.ReadBytes(4 * (storedCount - count))
             Next i
 
             ' The bank is replaced only after every read succeeds, so a failed read leaves the

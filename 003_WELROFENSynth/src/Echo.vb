@@ -41,7 +41,7 @@ Public Class Echo
     Private panDelay As Boolean = True
 
     ''' <summary>
-    ''' Each line holds 65536 samples, which caps the delay at that many samples.
+    ''' Each line holds 65536 samples, which caps the delay at 65535 samples.
     ''' </summary>
     Private leftDelayLine(DelayLineLength - 1) As Single
     Private rightDelayLine(DelayLineLength - 1) As Single
@@ -208,16 +208,16 @@ Public Class Echo
                 display = Synthesizer.DecibelToString(feedbackLevel)
             Case ParameterId.LeftDelay
                 If True Then
-                    ' Example: a setting of 0.5 at 44100 samples per second displays about
-                    ' 0.743.
-                    Dim seconds As Single = leftDelay * 65536 / SamplesPerSecond
+                    ' The delay in use: a setting of 0.5 at 44100 samples per second is 16384
+                    ' samples and displays about 0.372.
+                    Dim seconds As Single = leftDelayLineOffset / SamplesPerSecond
                     display = seconds.ToString(Synthesizer.FormatInfo)
                 End If
             Case ParameterId.PanDelay
                 display = If(panDelay = True, "On", "Off")
             Case ParameterId.RightDelay
                 If True Then
-                    Dim seconds As Single = rightDelay * 65536 / SamplesPerSecond
+                    Dim seconds As Single = rightDelayLineOffset / SamplesPerSecond
                     display = seconds.ToString(Synthesizer.FormatInfo)
                 End If
             Case ParameterId.WetDryMix
@@ -277,14 +277,15 @@ Public Class Echo
             Case ParameterId.LeftDelay
                 leftDelay = value
                 ' The offset is recomputed at once, so the next Process call uses the new
-                ' delay. Old line contents are kept.
-                leftDelayLineOffset = CInt(Truncate(65536 * (leftDelay * leftDelay)))
+                ' delay. Old line contents are kept. A setting of 1 gives the longest offset the
+                ' line holds, 65535, since 65536 would wrap to no delay at all.
+                leftDelayLineOffset = Min(CInt(Truncate(65536 * (leftDelay * leftDelay))), DelayLineMask)
             Case ParameterId.PanDelay
                 ' Values of 0.5 and above turn crossfeed on.
                 panDelay = If(value < 0.5, False, True)
             Case ParameterId.RightDelay
                 rightDelay = value
-                rightDelayLineOffset = CInt(Truncate(65536 * (rightDelay * rightDelay)))
+                rightDelayLineOffset = Min(CInt(Truncate(65536 * (rightDelay * rightDelay))), DelayLineMask)
             Case ParameterId.WetDryMix
                 mix = value
             Case Else

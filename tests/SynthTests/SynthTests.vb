@@ -178,6 +178,13 @@ Public Class SynthTests
         synthesizer = CreateSynthesizer(echo:=True)
         Dim right() As Single = Play(synthesizer, 24, score(synthesizer), 1)
         Assert.True(Peak(right, 7, 9) > 0.1)
+        ' The display is that delay in seconds; the longest setting, 1, still delays: the left
+        ' channel first sounds dry alone. Echo LeftDelay is the fourth parameter from the end.
+        synthesizer = CreateSynthesizer(echo:=True)
+        Assert.Equal((16384 / 44100.0!).ToString(Synthesizer.FormatInfo), synthesizer.GetParameterDisplay(synthesizer.ParameterCount - 4))
+        SetParameter(synthesizer, "Echo LeftDelay", 1)
+        left = Play(synthesizer, 8, score(synthesizer), 0)
+        Assert.InRange(Peak(left, 3, 5), 0.24, 0.26)
     End Sub
 
     <Fact>
@@ -221,6 +228,15 @@ Public Class SynthTests
         Assert.Equal("Monophonic", fresh.GetParameterDisplay(1))
         Assert.Throws(Of FileException)(Sub() fresh.LoadBank(programFile))
         Assert.Throws(Of FileException)(Sub() fresh.LoadProgram(bankFile))
+        ' A bank saved with more parameters per program (a second Echo) skips the extra values.
+        Dim wide As New Synthesizer(Example.SynthName, Function(r, b, n) New ExampleVoice(r, b, n), 8, Function(r, b) {New Echo(r, b), New Echo(r, b)})
+        wide.Send(Message(ChannelCommand.ProgramChange, 1, 0))
+        SetParameter(wide, "Amplitude", 0.5)
+        wide.Send(Message(ChannelCommand.ProgramChange, 0, 0))
+        wide.SaveBank(bankFile)
+        loaded.LoadBank(bankFile)
+        loaded.Send(Message(ChannelCommand.ProgramChange, 1, 0))
+        Assert.Equal(0.5, loaded.GetParameterValue(0))
         Dim other As New Synthesizer("Another Synth", Function(r, b, n) New ExampleVoice(r, b, n), 1, Function(r, b) New EffectComponent() {})
         Assert.Throws(Of FileException)(Sub() other.LoadBank(bankFile))
         File.Delete(bankFile)
