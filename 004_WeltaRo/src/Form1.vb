@@ -299,7 +299,7 @@ Partial Public Class Form1
             Case 51 : Return "General 4"
             Case 64 : Return "Dumper pedal"
             Case 65 : Return "Portamento on/off"
-            Case 66 : Return "Sustain on/off"
+            Case 66 : Return "Sostenuto on/off"
             Case 67 : Return "Soft pedal on/off"
             Case 68 : Return "Legato switch"
             Case 69 : Return "Hold 2"
@@ -329,7 +329,7 @@ Partial Public Class Form1
             Case 123 : Return "All note off"
             Case 124 : Return "Omni mode off"
             Case 125 : Return "Omni mode on"
-            Case 126 : Return "Poly mode on/off"
+            Case 126 : Return "Mono mode on"
             Case 127 : Return "Poly mode on"
         End Select
         ' Numbers with no case, such as 3 or 102, fall through to "Undefined(n)".
