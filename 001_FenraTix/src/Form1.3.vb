@@ -205,6 +205,8 @@ Partial Public Class Form1
       e.Graphics.FillRectangle(fillBrush, clipX, 0, 16, 10)
       e.Graphics.DrawIcon(My.Resources.UP, clipX, 0)            ' Draw an 'UpArrow' symbol in upper right corner
     End If
+    linearBrush.Dispose()
+    fillBrush.Dispose()
   End Sub
 
 #Region "Adding an ToolStripButton renderer"
@@ -227,6 +229,7 @@ Partial Public Class Form1
         Dim rect As New Rectangle(0, 0, e.Item.Width - 1, e.Item.Height - 1)
         Dim brush As New Drawing2D.LinearGradientBrush(rect, Color.Gold, Color.FromArgb(250, 250, 250), Drawing2D.LinearGradientMode.Vertical)
         e.Graphics.FillRectangle(brush, rect)
+        brush.Dispose()
         e.Graphics.DrawRectangle(Pens.Orange, rect)
       Else
         MyBase.OnRenderButtonBackground(e)

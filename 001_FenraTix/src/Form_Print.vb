@@ -37,6 +37,8 @@ Public Class Form_Print
         SetPrinterSettings()
         Save_INI()
         EnableDisableApplication(True)
+        ' The snapshot is only needed while this window prints or previews.
+        If bmp1 IsNot Nothing Then bmp1.Dispose()
     End Sub
 
     Private Sub EnableDisableApplication(ByVal Enable As Boolean)
@@ -217,6 +219,7 @@ Public Class Form_Print
 
         Dim bmpResized As Bitmap = BmpResize_AllParams(bmp1, 0, 0, bmp1.Width, bmp1.Height, 0, 0, iw, h, 7)
         e.Graphics.DrawImage(bmpResized, 16, 16)
+        bmpResized.Dispose()
         e.HasMorePages = False
     End Sub
 
@@ -250,6 +253,7 @@ Public Class Form_Print
         c.Width = dw
         c.Height = dh
         g.DrawImage(bmp, c, sx, sy, sw, sh, GraphicsUnit.Pixel)
+        g.Dispose()
     End Function
 
     Private Sub SetQuality(ByVal g As Graphics, ByVal nQuality As Integer)

@@ -213,7 +213,7 @@ Friend Class GraphEcg
                 ' Calc trace for XXX mS    and   XXX BPM
                 '================================================================
                 Dim deltaX = x - lastX
-                ' On the first beat lastX is 9999, so deltaX is negative and no new text is set.
+                ' On the first beat lastX is 9999, so deltaX is negative and no text is shown.
                 Dim xm = x - deltaX / 2
                 lastX = CInt(x)
 
@@ -228,6 +228,9 @@ Friend Class GraphEcg
                             TextNN &= " mS"
                             TextBpm &= " bpm"
                         End If
+                    Else
+                        TextNN = ""
+                        TextBpm = ""
                     End If
 
                     ' Draw trace for XXX mS    and   XXX BPM  
@@ -255,7 +258,9 @@ Friend Class GraphEcg
                 WaitForRedCircle += 1
                 If WaitForRedCircle < 5 Then
                     g.FillEllipse(Brushes.Red, wpix - 6 * 21, 8, 26, 26)
-                    g.DrawEllipse(New Pen(Color.FromArgb(70, 70, 70), 3), wpix - 6 * 21, 8, 26, 26)
+                    Using circlePen As New Pen(Color.FromArgb(70, 70, 70), 3)
+                        g.DrawEllipse(circlePen, wpix - 6 * 21, 8, 26, 26)
+                    End Using
                 Else
                     FlagRedCircle = False
                     WaitForRedCircle = 0
@@ -396,6 +401,7 @@ Friend Class GraphEcg
             End If
         End If
 
+        g.Dispose()
         ' Drawing into Image does not repaint the control by itself.
         pbox.Invalidate()
 

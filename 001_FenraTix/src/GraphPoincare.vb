@@ -176,8 +176,9 @@ Public Class GraphPoincare
         Next
 
         Dim ArrayLen As Integer = ArrayRR.Length
-        ' Returns after the grid, so with no intervals the statistics keep their earlier values.
-        If ArrayLen = 0 Then Return
+        ' Returns after the grid; with no intervals the statistics are cleared, which GetResults
+        ' reports as invalid data.
+        If ArrayLen = 0 Then SDNN = 0 : RMSSD = 0 : g.Dispose() : Return
 
         Dim MillisecA As Single
         Dim MillisecB As Single
@@ -300,6 +301,7 @@ Public Class GraphPoincare
                 Dim angle As Single = CSng(180 / Math.PI * Math.Atan2(wpix, hpix))
                 mx.RotateAt(angle, New PointF(xx, x))
                 g.Transform = mx
+                mx.Dispose()
 
                 Dim rect As New RectangleF(xx - aSD1 / 2, x - aSD2 / 2, aSD1, aSD2)
                 g.DrawEllipse(tracePen3, rect)
@@ -312,6 +314,7 @@ Public Class GraphPoincare
                 g.DrawString("SD2", textFont, textBrush5, -x + aSD2 / 8, xx + 3)
                 g.ResetTransform()
             Catch
+                g.ResetTransform()
             End Try
 
         End If
@@ -337,6 +340,7 @@ Public Class GraphPoincare
             g.ResetTransform()
         End If
 
+        g.Dispose()
         pbox.Invalidate()
 
     End Sub

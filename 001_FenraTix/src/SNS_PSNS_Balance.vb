@@ -348,7 +348,15 @@ Public Class SNS_PSNS_Balance
         '------------------------------------------------
         '   Fill InfoText Rectangle, if not empty
         '------------------------------------------------
-        If InfoTextRectangle.Width > 0 Then gr.FillRectangle(New SolidBrush(Color.FromArgb(100, 100, 255, 100)), InfoTextRectangle)
+        If InfoTextRectangle.Width > 0 Then
+            Using infoBrush As New SolidBrush(Color.FromArgb(100, 100, 255, 100))
+                gr.FillRectangle(infoBrush, InfoTextRectangle)
+            End Using
+        End If
+        textFontSmall.Dispose()
+        textFontMainLabel.Dispose()
+        textFontSecondLabel.Dispose()
+        gr.Dispose()
 
         ' Drawing into Image does not repaint the control, so a repaint is requested.
         pbox.Invalidate()
