@@ -34,10 +34,6 @@ Public Class DataTests
         Form.FindBeats()
     End Sub
 
-    Private Shared Function Samples() As Single()
-        Return Enumerable.Range(0, ArrayPulses.Length).Select(Function(i) ArrayPulses.GetValue(i)).ToArray()
-    End Function
-
     <Fact>
     Public Sub F10_SaveLoadData_RoundTrip_MalformedFileRefused()
         Dim file1 As String = Path.Combine(Dir, "rec.txt")
@@ -46,7 +42,7 @@ Public Class DataTests
         Form.SetUserData("Nome: Anna" & vbCrLf & " Testo libero" & vbCrLf & "ok")
         Form.txt_UserText.Text = "first" & vbCrLf & "second"
         Form.SaveData(file1)
-        Dim saved() As Single = Samples()
+        Dim saved() As Single = Values(ArrayPulses)
 
         Record(1200)
         Form.txt_UserID.Text = ""
@@ -56,7 +52,7 @@ Public Class DataTests
         Form.RunStartStop()
         Assert.True(Form.LoadData(file1))
         Assert.False(Running)
-        Assert.Equal(saved, Samples())
+        Assert.Equal(saved, Values(ArrayPulses))
         Assert.Equal("ID-7", Form.txt_UserID.Text)
         Assert.Equal("Nome: Anna" & vbCrLf & " Testo libero" & vbCrLf & "ok", Form.UserData)
         Assert.Equal("first" & vbCrLf & "second", Form.txt_UserText.Text)
@@ -75,7 +71,7 @@ Public Class DataTests
         Next
         Assert.False(Form.LoadData(Path.Combine(Dir, "none.txt")))
         Assert.Same(loaded, ArrayPulses)
-        Assert.Equal(saved, Samples())
+        Assert.Equal(saved, Values(ArrayPulses))
         Assert.Equal("ID-7", Form.txt_UserID.Text)
         Assert.Equal(8, ArrayRR.Length)
     End Sub

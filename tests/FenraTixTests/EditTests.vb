@@ -39,10 +39,6 @@ Public Class EditTests
         EcgGraph.Update(Form.pbox_GraphEcg)
     End Sub
 
-    Private Shared Function Values(ByVal a As Data_Array) As Single()
-        Return Enumerable.Range(0, a.Length).Select(Function(i) a.GetValue(i)).ToArray()
-    End Function
-
     <Fact>
     Public Sub F6_EcgSpeedMovingPaperDarkColorsTrigger()
         Dim speeds As New List(Of Integer)

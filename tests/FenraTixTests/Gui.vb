@@ -1,5 +1,6 @@
 ''' <summary>
-''' Raises events as the user's mouse and keys do, through the protected On... methods.
+''' Raises events as the user's mouse and keys do, through the protected On... methods, and reads
+''' the samples of a Data_Array.
 ''' </summary>
 Friend Module Gui
 
@@ -11,5 +12,9 @@ Friend Module Gui
     Friend Sub ClickButton(ByVal b As FenraTix.MyButton)
         Invoke(b, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, b.Width \ 2, b.Height \ 2, 0))
     End Sub
+
+    Friend Function Values(ByVal a As FenraTix.Data_Array) As Single()
+        Return Enumerable.Range(0, a.Length).Select(Function(i) a.GetValue(i)).ToArray()
+    End Function
 
 End Module
