@@ -28,10 +28,9 @@ Public Class Echo
 #Region " Fields "
 
     ''' <summary>
-    ''' This mask wraps positions only while DelayLineLength is a power of two and the mask
-    ''' equals DelayLineLength - 1.
+    ''' This mask wraps positions only while DelayLineLength is a power of two.
     ''' </summary>
-    Private Const DelayLineMask As Integer = (65536 - 1)
+    Private Const DelayLineMask As Integer = (DelayLineLength - 1)
     Private Const DelayLineLength As Integer = 65536
 
     Private mix As Single = 0.75F
@@ -68,8 +67,8 @@ Public Class Echo
 
         ' The offset grows with the square of the setting, giving finer control at short
         ' delays. Example: 0.5 gives 16384 samples and 0.25 gives 4096.
-        leftDelayLineOffset = CInt(Truncate(65536 * (leftDelay * leftDelay)))
-        rightDelayLineOffset = CInt(Truncate(65536 * (rightDelay * rightDelay)))
+        leftDelayLineOffset = CInt(Truncate(DelayLineLength * (leftDelay * leftDelay)))
+        rightDelayLineOffset = CInt(Truncate(DelayLineLength * (rightDelay * rightDelay)))
         index = 0
 
     End Sub
@@ -207,19 +206,15 @@ Public Class Echo
             Case ParameterId.Feedback
                 display = Synthesizer.DecibelToString(feedbackLevel)
             Case ParameterId.LeftDelay
-                If True Then
-                    ' The delay in use: a setting of 0.5 at 44100 samples per second is 16384
-                    ' samples and displays about 0.372.
-                    Dim seconds As Single = leftDelayLineOffset / SamplesPerSecond
-                    display = seconds.ToString(Synthesizer.FormatInfo)
-                End If
+                ' The delay in use: a setting of 0.5 at 44100 samples per second is 16384
+                ' samples and displays about 0.372.
+                Dim seconds As Single = leftDelayLineOffset / SamplesPerSecond
+                display = seconds.ToString(Synthesizer.FormatInfo)
             Case ParameterId.PanDelay
                 display = If(panDelay = True, "On", "Off")
             Case ParameterId.RightDelay
-                If True Then
-                    Dim seconds As Single = rightDelayLineOffset / SamplesPerSecond
-                    display = seconds.ToString(Synthesizer.FormatInfo)
-                End If
+                Dim seconds As Single = rightDelayLineOffset / SamplesPerSecond
+                display = seconds.ToString(Synthesizer.FormatInfo)
             Case ParameterId.WetDryMix
                 display = Synthesizer.DecibelToString(mix)
             Case Else
@@ -279,13 +274,13 @@ Public Class Echo
                 ' The offset is recomputed at once, so the next Process call uses the new
                 ' delay. Old line contents are kept. A setting of 1 gives the longest offset the
                 ' line holds, 65535, since 65536 would wrap to no delay at all.
-                leftDelayLineOffset = Min(CInt(Truncate(65536 * (leftDelay * leftDelay))), DelayLineMask)
+                leftDelayLineOffset = Min(CInt(Truncate(DelayLineLength * (leftDelay * leftDelay))), DelayLineMask)
             Case ParameterId.PanDelay
                 ' Values of 0.5 and above turn crossfeed on.
                 panDelay = If(value < 0.5, False, True)
             Case ParameterId.RightDelay
                 rightDelay = value
-                rightDelayLineOffset = Min(CInt(Truncate(65536 * (rightDelay * rightDelay))), DelayLineMask)
+                rightDelayLineOffset = Min(CInt(Truncate(DelayLineLength * (rightDelay * rightDelay))), DelayLineMask)
             Case ParameterId.WetDryMix
                 mix = value
             Case Else

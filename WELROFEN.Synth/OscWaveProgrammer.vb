@@ -27,92 +27,82 @@ Public Class OscWaveProgrammer
 
     Public Function GetParameterName(ByVal index As Integer) As String Implements IProgrammable.GetParameterName
         ' Only index 0 exists, matching ParameterCount.
-        If ((index < 0) OrElse (index >= 1)) Then
+        If ((index < 0) OrElse (index >= Me.ParameterCount)) Then
             Throw New ArgumentOutOfRangeException("index")
         End If
-        Dim str As String = String.Empty
-        Dim str2 As String = Me.name
-        If Not String.IsNullOrEmpty(str2) Then
-            str2 = (str2 & " ")
+        Dim parameterName As String = String.Empty
+        Dim prefix As String = Me.name
+        If Not String.IsNullOrEmpty(prefix) Then
+            prefix = (prefix & " ")
         End If
         Select Case CType(index, ParameterId)
             Case ParameterId.WaveformType
-                str = (str2 & "Waveform")
-                Exit Select
+                parameterName = (prefix & "Waveform")
             Case Else
                 ' Debug.Fail only acts in debug builds; otherwise an empty string is returned.
                 Debug.Fail("Unhandled parameter")
-                Exit Select
         End Select
-        Return str
+        Return parameterName
     End Function
 
     Public Function GetParameterLabel(ByVal index As Integer) As String Implements IProgrammable.GetParameterLabel
-        If ((index < 0) OrElse (index >= 1)) Then
+        If ((index < 0) OrElse (index >= Me.ParameterCount)) Then
             Throw New ArgumentOutOfRangeException("index")
         End If
-        Dim str As String = String.Empty
+        Dim label As String = String.Empty
         Select Case CType(index, ParameterId)
             Case ParameterId.WaveformType
-                str = "Type"
-                Exit Select
+                label = "Type"
             Case Else
                 Debug.Fail("Unhandled parameter")
-                Exit Select
         End Select
-        Return str
+        Return label
     End Function
 
     Public Function GetParameterDisplay(ByVal index As Integer) As String Implements IProgrammable.GetParameterDisplay
-        If ((index < 0) OrElse (index >= 1)) Then
+        If ((index < 0) OrElse (index >= Me.ParameterCount)) Then
             Throw New ArgumentOutOfRangeException("index")
         End If
-        Dim str As String = String.Empty
+        Dim display As String = String.Empty
         Select Case CType(index, ParameterId)
             Case ParameterId.WaveformType
-                str = Me.type.ToString
-                Exit Select
+                display = Me.type.ToString
             Case Else
                 Debug.Fail("Unhandled parameter")
-                Exit Select
         End Select
-        Return str
+        Return display
     End Function
 
     Public Function GetParameterValue(ByVal index As Integer) As Single Implements IProgrammable.GetParameterValue
-        If ((index < 0) OrElse (index >= 1)) Then
+        If ((index < 0) OrElse (index >= Me.ParameterCount)) Then
             Throw New ArgumentOutOfRangeException("index")
         End If
-        Dim num As Single = 0.0!
+        Dim value As Single = 0.0!
         Select Case CType(index, ParameterId)
             Case ParameterId.WaveformType
                 ' Spreads the eight types over 0..1 in steps of 1/7; Sine (3) gives about
                 ' 0.4286.
-                num = (CType(Me.type, Integer) / 7)
-                Exit Select
+                value = (Me.type / (WaveformTypeCount - 1))
             Case Else
                 Debug.Fail("Unhandled parameter")
-                Exit Select
         End Select
-        Return num
+        Return value
     End Function
 
     Public Sub SetParameterValue(ByVal index As Integer, ByVal value As Single) Implements IProgrammable.SetParameterValue
-        If ((index < 0) OrElse (index >= 1)) Then
+        If ((index < 0) OrElse (index >= Me.ParameterCount)) Then
             Throw New ArgumentOutOfRangeException("index")
         End If
         Select Case CType(index, ParameterId)
             Case ParameterId.WaveformType
                 ' CInt rounds to nearest with ties to even, so 0.5 gives 3.5 and picks Bell
                 ' (4), while 0.4286 comes back as Sine.
-                Me.type = CType(CInt(7.0! * value), WaveformType)
+                Me.type = CType(CInt((WaveformTypeCount - 1) * value), WaveformType)
                 ' The wavetable is looked up by the enum member's name, so renaming a member
                 ' changes what is loaded.
                 Me.osc.Wavetable = Wavetable.Load(Me.type.ToString)
-                Exit Select
             Case Else
                 Debug.Fail("Unhandled parameter")
-                Exit Select
         End Select
     End Sub
 

@@ -20,7 +20,7 @@ Friend NotInheritable Class Program
             Throw New ArgumentOutOfRangeException("parameterCount")
         End If
         Me.synthName = synthName
-        Me.programName = "Empty"
+        Me.programName = ProgramNameDefaultValue
         Me.values = New Single(parameterCount - 1) {}
     End Sub
 
@@ -42,7 +42,7 @@ Friend NotInheritable Class Program
         ' that many Singles.
         Using fileStream As New FileStream(fileName, FileMode.Open, FileAccess.Read)
             Dim reader As New BinaryReader(fileStream)
-            If (reader.ReadString <> "Synth Program File") Then
+            If (reader.ReadString <> ProgramFileHeader) Then
                 reader.Close()
                 Throw New FileException("Wrong type of file.")
             End If
@@ -51,22 +51,22 @@ Friend NotInheritable Class Program
                 reader.Close()
                 Throw New FileException("Wrong type of file.")
             End If
-            Dim num As Integer = reader.ReadInt32
+            Dim count As Integer = reader.ReadInt32
             ' Reads at most ParameterCount values. Extra values in the file are left unread,
             ' missing ones stay 0, and a negative count reads none.
-            num = If((num < Me.ParameterCount), num, Me.ParameterCount)
-            Dim str As String = reader.ReadString
-            Dim singleArray As Single() = New Single(Me.ParameterCount - 1) {}
-            For i As Integer = 0 To num - 1
-                singleArray(i) = reader.ReadSingle
-                If ((singleArray(i) < 0.0!) OrElse (singleArray(i) > 1.0!)) Then
+            count = If((count < Me.ParameterCount), count, Me.ParameterCount)
+            Dim loadedName As String = reader.ReadString
+            Dim loadedValues As Single() = New Single(Me.ParameterCount - 1) {}
+            For i As Integer = 0 To count - 1
+                loadedValues(i) = reader.ReadSingle
+                If ((loadedValues(i) < 0.0!) OrElse (loadedValues(i) > 1.0!)) Then
                     ' Throwing here leaves the name and values as they were, since both are
                     ' assigned only after the loop.
                     Throw New FileException("Program file value out of range.")
                 End If
             Next
-            Me.programName = str
-            Me.values = singleArray
+            Me.programName = loadedName
+            Me.values = loadedValues
         End Using
     End Sub
 
@@ -74,7 +74,7 @@ Friend NotInheritable Class Program
         ' FileMode.Create replaces any existing file.
         Using fileStream As New FileStream(fileName, FileMode.Create)
             Dim writer As New BinaryWriter(fileStream)
-            writer.Write("Synth Program File")
+            writer.Write(ProgramFileHeader)
             writer.Write(Me.synthName)
             ' Field order must match what Load reads.
             writer.Write(Me.ParameterCount)

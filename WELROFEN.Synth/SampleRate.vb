@@ -6,7 +6,7 @@ Public Class SampleRate
 
     ' Fields
     Public Const SampleRateDefaultValue As Integer = 44100
-    Private m_samplesPerSecond As Integer = 44100
+    Private m_samplesPerSecond As Integer = SampleRateDefaultValue
 
     ' Events
     Public Event SampleRateChanged As EventHandler

@@ -30,8 +30,8 @@ Public Class StereoBuffer
     Public Sub Clear()
         Dim i As Integer
         For i = 0 To Me.BufferSize - 1
-            ' Zeroes the right sample and passes the same 0 on to the left in one statement.
-            Me.buffer(0, i) = InlineAssignHelper(Me.buffer(1, i), 0.0!)
+            Me.buffer(0, i) = 0.0!
+            Me.buffer(1, i) = 0.0!
         Next i
     End Sub
 
@@ -60,15 +60,15 @@ Public Class StereoBuffer
     ''' Largest absolute sample on one channel; 0 for an empty buffer.
     ''' </summary>
     Private Function GetPeak(ByVal channel As Integer) As Single
-        Dim num As Single = 0.0!
+        Dim peak As Single = 0.0!
         Dim i As Integer
         For i = 0 To Me.BufferSize - 1
-            Dim singleValue As Single = Math.Abs(Me.buffer(channel, i))
-            If (singleValue > num) Then
-                num = singleValue
+            Dim sample As Single = Math.Abs(Me.buffer(channel, i))
+            If (sample > peak) Then
+                peak = sample
             End If
         Next i
-        Return num
+        Return peak
     End Function
 
     ''' <summary>
@@ -120,11 +120,6 @@ Public Class StereoBuffer
         RaiseEvent BufferSizeChanged(Me, e)
     End Sub
 
-    Private Shared Function InlineAssignHelper(Of T)(ByRef target As T, ByVal value As T) As T
-        target = value
-        Return value
-    End Function
-
 
     ' Properties
     Public Property BufferSize As Integer
@@ -148,73 +143,65 @@ Public Class StereoBuffer
 
     ' Interface: IProgrammable
     Public Function GetParameterName(ByVal index As Integer) As String Implements IProgrammable.GetParameterName
-        If ((index < 0) OrElse (index >= 1)) Then
+        If ((index < 0) OrElse (index >= Me.ParameterCount)) Then
             Throw New ArgumentOutOfRangeException("index")
         End If
-        Dim str As String = String.Empty
+        Dim name As String = String.Empty
         Select Case CType(index, ParameterId)
             Case ParameterId.Amplitude
-                str = "Amplitude"
-                Exit Select
+                name = "Amplitude"
             Case Else
                 Debug.Fail("Unhandled parameter")
-                Exit Select
         End Select
-        Return str
+        Return name
     End Function
 
     Public Function GetParameterLabel(ByVal index As Integer) As String Implements IProgrammable.GetParameterLabel
-        If ((index < 0) OrElse (index >= 1)) Then
+        If ((index < 0) OrElse (index >= Me.ParameterCount)) Then
             Throw New ArgumentOutOfRangeException("index")
         End If
-        Dim str As String = String.Empty
+        Dim label As String = String.Empty
         Select Case CType(index, ParameterId)
             Case ParameterId.Amplitude
                 ' The stored value is the linear gain multiplied into samples; only the shown
                 ' text comes from Synthesizer.DecibelToString.
-                str = "dB"
-                Exit Select
+                label = "dB"
             Case Else
                 Debug.Fail("Unhandled parameter")
-                Exit Select
         End Select
-        Return str
+        Return label
     End Function
 
     Public Function GetParameterDisplay(ByVal index As Integer) As String Implements IProgrammable.GetParameterDisplay
-        If ((index < 0) OrElse (index >= 1)) Then
+        If ((index < 0) OrElse (index >= Me.ParameterCount)) Then
             Throw New ArgumentOutOfRangeException("index")
         End If
-        Dim str As String = String.Empty
+        Dim display As String = String.Empty
         Select Case CType(index, ParameterId)
             Case ParameterId.Amplitude
-                str = Synthesizer.DecibelToString(Me.amplitude)
-                Exit Select
+                display = Synthesizer.DecibelToString(Me.amplitude)
             Case Else
                 Debug.Fail("Unhandled parameter")
-                Exit Select
         End Select
-        Return str
+        Return display
     End Function
 
     Public Function GetParameterValue(ByVal index As Integer) As Single Implements IProgrammable.GetParameterValue
-        If ((index < 0) OrElse (index >= 1)) Then
+        If ((index < 0) OrElse (index >= Me.ParameterCount)) Then
             Throw New ArgumentOutOfRangeException("index")
         End If
-        Dim num As Single = 0.0!
+        Dim value As Single = 0.0!
         Select Case CType(index, ParameterId)
             Case ParameterId.Amplitude
-                num = Me.amplitude
-                Exit Select
+                value = Me.amplitude
             Case Else
                 Debug.Fail("Unhandled parameter")
-                Exit Select
         End Select
-        Return num
+        Return value
     End Function
 
     Public Sub SetParameterValue(ByVal index As Integer, ByVal value As Single) Implements IProgrammable.SetParameterValue
-        If ((index < 0) OrElse (index >= 1)) Then
+        If ((index < 0) OrElse (index >= Me.ParameterCount)) Then
             Throw New ArgumentOutOfRangeException("index")
         ElseIf ((value < 0.0!) OrElse (value > 1.0!)) Then
             Throw New ArgumentOutOfRangeException("value")
@@ -222,10 +209,8 @@ Public Class StereoBuffer
         Select Case CType(index, ParameterId)
             Case ParameterId.Amplitude
                 Me.amplitude = value
-                Exit Select
             Case Else
                 Debug.Fail("Unhandled parameter")
-                Exit Select
         End Select
     End Sub
 

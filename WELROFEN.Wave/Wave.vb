@@ -182,7 +182,7 @@ Public NotInheritable Class WaveWriter
         CalculateBlockAlign(channelCount, bitsPerSample)
         ' This uses m_blockAlign, so it must follow CalculateBlockAlign. Both must run before
         ' WriteRiffChunk puts their values into the format chunk.
-        CalcuateAverageBytesPerSecond(samplesPerSecond)
+        CalculateAverageBytesPerSecond(samplesPerSecond)
 
         ' Write the necessary header info to the stream.
         WriteRiffChunk(channelCount, samplesPerSecond, bitsPerSample)
@@ -261,7 +261,7 @@ Public NotInheritable Class WaveWriter
     ''' <summary>
     ''' For example, 4 bytes per block at 44100 samples per second gives 176400.
     ''' </summary>
-    Private Sub CalcuateAverageBytesPerSecond(ByVal samplesPerSecond As Integer)
+    Private Sub CalculateAverageBytesPerSecond(ByVal samplesPerSecond As Integer)
         m_averageBytesPerSecond = m_blockAlign * samplesPerSecond
     End Sub
 
