@@ -95,7 +95,7 @@ Partial Public Class Form1
         ' With no devices the list is left as it is, so the current text stays.
         If InputDevice.DeviceCount <= 0 Then Exit Sub
         ' save the selected name
-        Dim VersaName As String = cmb_InputDevice.Items(0).ToString
+        Dim selectedName As String = cmb_InputDevice.Items(0).ToString
         ' load items
         cmb_InputDevice.ItemHeight = 16
         cmb_InputDevice.Items.Clear()
@@ -111,7 +111,7 @@ Partial Public Class Form1
 
         ' The name shown before the rebuild was kept from item 0. It is applied again by text, so
         ' the shown choice survives the list being rebuilt.
-        Combo_SetIndex_FromString(cmb_InputDevice, VersaName)
+        Combo_SetIndex_FromString(cmb_InputDevice, selectedName)
     End Sub
     Private Sub cmb_InputDevice_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmb_InputDevice.DropDownClosed
         cmb_InputDevice.ItemHeight = 12
