@@ -110,7 +110,7 @@ Partial Public Class Form1
     ' The index comes from the last character of the control name, so every panel name must end in
     ' one digit from 1 to 7 that matches its PanelHeight slot. A name ending in a non-digit gives
     ' Val 0, and a two-digit suffix keeps only its last digit.
-    Dim buttonIdx As Integer = CInt(Val(gbox.Name.Substring(gbox.Name.Length - 1))) ' Grab last character of groupbox name, it contains relevant number index
+    Dim panelIdx As Integer = CInt(Val(gbox.Name.Substring(gbox.Name.Length - 1))) ' Grab last character of groupbox name, it contains relevant number index
     ' 24 pixels is the collapsed height, so anything taller counts as expanded and is collapsed.
     If gbox.Height > 24 Then
       ' Collapse panel and return
@@ -118,19 +118,19 @@ Partial Public Class Form1
       Exit Sub
     End If
     ' Expand panel
-    gbox.Height = PanelHeight(buttonIdx)
+    gbox.Height = PanelHeight(panelIdx)
   End Sub
   ' End of ToggleGboxHeight
 
   Private Sub SetGboxHeight(ByVal gbox As GroupBox)             ' Set Groupbox height based upon set panelheight
-    Dim buttonIdx As Integer = CInt(Val(gbox.Name.Substring(gbox.Name.Length - 1))) ' Grab last character of groupbox name, it contains relevant number index
+    Dim panelIdx As Integer = CInt(Val(gbox.Name.Substring(gbox.Name.Length - 1))) ' Grab last character of groupbox name, it contains relevant number index
     ' This reapplies the stored height to any expanded panel. A collapsed panel also hides its
     ' children so nothing draws below the 24 pixel header.
     If gbox.Height <= 24 Then                                   ' Reduce to smallest size
       gbox.Height = 24
       SetChildControlsVisibility(gbox, False)
     Else                                                        ' Set to PanelHeight size
-      gbox.Height = PanelHeight(buttonIdx)
+      gbox.Height = PanelHeight(panelIdx)
       SetChildControlsVisibility(gbox, True)
     End If
   End Sub

@@ -115,7 +115,7 @@ Friend Class GraphEcg
 
         If pbox.Image Is Nothing Then Return
 
-        Dim ArrayDataEnd As Integer
+        Dim ArrayDataFirst As Integer
 
         Dim TriggerRised As Boolean = Running And TriggerEnabled And Not RefreshNeeded
         Dim TextNN As String = ""
@@ -133,18 +133,18 @@ Friend Class GraphEcg
         g.Clear(BackColor)
         g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
 
-        ' Ends up as the index of the first sample shown: the last sample, minus the scroll offset
+        ' The index of the first sample shown: the last sample, minus the scroll offset
         ' (DeltaTime ms at 2 ms per sample), minus one window of samples.
-        ArrayDataEnd = ArrayPulses.Length - 1
-        ArrayDataEnd -= CInt(DeltaTime / 2)
-        ArrayDataEnd -= CInt(wpix * kw)
+        ArrayDataFirst = ArrayPulses.Length - 1
+        ArrayDataFirst -= CInt(DeltaTime / 2)
+        ArrayDataFirst -= CInt(wpix * kw)
 
 
         Dim TimeOffset As Single
         If MovingPaper And Not TriggerRised Then
             ' Shifts the grid by the left edge's pixel position modulo a tenth of the width, so
             ' the paper appears to move with the trace.
-            TimeOffset = ArrayDataEnd / kw Mod (wpix / 10.0F) + wpix * 0.08F
+            TimeOffset = ArrayDataFirst / kw Mod (wpix / 10.0F) + wpix * 0.08F
         Else
             TimeOffset = 0
         End If
@@ -174,8 +174,8 @@ Friend Class GraphEcg
 
         ' Positions in ms at 2 ms per sample. rightPos is the right edge after scrolling, and
         ' dataStart is the left edge one window earlier.
-        Dim leftPos = ArrayPulses.Length * 2
-        Dim rightPos As Integer = CInt(leftPos - DeltaTime)
+        Dim newestPos = ArrayPulses.Length * 2
+        Dim rightPos As Integer = CInt(newestPos - DeltaTime)
         Dim dataStart As Integer = rightPos - CInt(wpix * kw) * 2
 
         Dim TextBpm As String = ""
@@ -194,7 +194,7 @@ Friend Class GraphEcg
             ' each label sits midway to the previous beat.
             If idx > dataStart - 1000 And idx < rightPos + 1000 Then
 
-                x = CSng(((idx - dataStart) / kw / 2))
+                x = (idx - dataStart) / kw / 2
                 ' Last_MS carries over from earlier beats and frames, so the first beat in view is
                 ' compared with whatever interval was stored last.
                 lastDeltaMs = Math.Abs(ArrayRR.Values(i) - Last_MS)
@@ -316,7 +316,7 @@ Friend Class GraphEcg
         End If
 
         ' In trigger mode the trace is drawn 280 px further left. The samples read are the same.
-        Dim TraceDelta As Integer = CInt(If(TriggerRised, 280, 0))
+        Dim TraceDelta As Integer = If(TriggerRised, 280, 0)
 
         ' WRITE ECG TRACE
         '------------------------------------------------------------
@@ -324,7 +324,7 @@ Friend Class GraphEcg
         Dim X1 As Single = -1
         Dim Y0 As Single = 0
         Dim ArrayY As Single
-        Dim arrayPos As Single = ArrayDataEnd
+        Dim arrayPos As Single = ArrayDataFirst
         For xx As Integer = 0 - TraceDelta To wpix - 5 - TraceDelta
             ' Snapping to whole multiples of kw makes the sampled indices independent of the
             ' scroll offset, so the same samples are picked as the view moves.
@@ -345,16 +345,16 @@ Friend Class GraphEcg
         ' ----------------------------------------------------------
         If Not Running Then
             ' Index of the sample at the right edge.
-            Dim arrayDataLast As Integer = CInt(ArrayDataEnd + wpix * kw)
+            Dim arrayDataLast As Integer = CInt(ArrayDataFirst + wpix * kw)
             ' -1 marks no selection. The box shows only when at least one end lies inside the
             ' window, so a selection wider than the whole view stays hidden.
             If ArrayPulses.SelectionStart > -1 And ArrayPulses.SelectionEnd > -1 _
-                And (ArrayPulses.SelectionStart > ArrayDataEnd And ArrayPulses.SelectionStart < arrayDataLast _
-                  Or ArrayPulses.SelectionEnd > ArrayDataEnd And ArrayPulses.SelectionEnd < arrayDataLast) Then
+                And (ArrayPulses.SelectionStart > ArrayDataFirst And ArrayPulses.SelectionStart < arrayDataLast _
+                  Or ArrayPulses.SelectionEnd > ArrayDataFirst And ArrayPulses.SelectionEnd < arrayDataLast) Then
 
 
-                Dim SelX1 As Integer = CInt(((ArrayPulses.SelectionStart - ArrayDataEnd) / kw))
-                Dim SelX2 As Integer = CInt(((ArrayPulses.SelectionEnd - ArrayDataEnd) / kw))
+                Dim SelX1 As Integer = CInt(((ArrayPulses.SelectionStart - ArrayDataFirst) / kw))
+                Dim SelX2 As Integer = CInt(((ArrayPulses.SelectionEnd - ArrayDataFirst) / kw))
 
 
                 g.FillRectangle(Hilightbrush, SelX1, 0, SelX2 - SelX1, Hpix * 0.5F)

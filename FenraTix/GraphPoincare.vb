@@ -180,8 +180,8 @@ Public Class GraphPoincare
         ' reports as invalid data.
         If ArrayLen = 0 Then SDNN = 0 : RMSSD = 0 : g.Dispose() : Return
 
-        Dim MillisecA As Single
-        Dim MillisecB As Single
+        Dim BpmA As Single
+        Dim BpmB As Single
 
         ' Calculate average
         '------------------------------------------------------------
@@ -190,17 +190,16 @@ Public Class GraphPoincare
         NNTotal = 0
         For i As Integer = 0 To ArrayLen - 2
 
-            ' MillisecA and MillisecB hold rates in bpm. A pair counts only when both beats are
-            ' inside the bpm range.
-            MillisecA = kms / ArrayRR.Values(i)
-            MillisecB = kms / ArrayRR.Values(i + 1)
-            If MillisecA >= MinBpmScale And MillisecA <= MaxBpmScale _
-             And MillisecB >= MinBpmScale And MillisecB <= MaxBpmScale Then
+            ' A pair counts only when both beats are inside the bpm range.
+            BpmA = kms / ArrayRR.Values(i)
+            BpmB = kms / ArrayRR.Values(i + 1)
+            If BpmA >= MinBpmScale And BpmA <= MaxBpmScale _
+             And BpmB >= MinBpmScale And BpmB <= MaxBpmScale Then
 
                 NNTotal += 1
                 ' Converted back to ms, so the means are in ms.
-                Dim t1 As Double = kms / MillisecA
-                Dim t2 As Double = kms / MillisecB
+                Dim t1 As Double = kms / BpmA
+                Dim t2 As Double = kms / BpmB
                 Mean1 += t1
                 Mean2 += t2
             End If
@@ -224,16 +223,16 @@ Public Class GraphPoincare
         RMSSD = 0
 
         For i As Integer = 0 To ArrayLen - 2
-            MillisecA = kms / ArrayRR.Values(i)             ' X ---- RR  (i)
-            MillisecB = kms / ArrayRR.Values(i + 1)         ' Y ---- RR  (i +1)
-            Dim t1 As Double = kms / MillisecA      ' t1 = RR(i)
-            Dim t2 As Double = kms / MillisecB      ' t2 = RR(i +1)
+            BpmA = kms / ArrayRR.Values(i)             ' X ---- RR  (i)
+            BpmB = kms / ArrayRR.Values(i + 1)         ' Y ---- RR  (i +1)
+            Dim t1 As Double = kms / BpmA      ' t1 = RR(i)
+            Dim t2 As Double = kms / BpmB      ' t2 = RR(i +1)
 
             Dim t3 As Double = t1 - t2
             Dim t4 As Double = Math.Abs(t3)    ' t4 = |RR(i) - RR(i+ 1)|          ' usually 50
 
-            If MillisecA >= MinBpmScale And MillisecA <= MaxBpmScale _
-             And MillisecB >= MinBpmScale And MillisecB <= MaxBpmScale Then
+            If BpmA >= MinBpmScale And BpmA <= MaxBpmScale _
+             And BpmB >= MinBpmScale And BpmB <= MaxBpmScale Then
 
                 ' Counts successive differences over 50 ms.
                 If t4 > 50 And t4 < 9999 Then
@@ -247,15 +246,15 @@ Public Class GraphPoincare
 
                 ' RR(i) maps linearly onto the ms range. With 375..1500 ms, 937.5 ms lands
                 ' mid-width.
-                Dim xx As Single = CSng(wpix * (t1 - MinMillisec) / (MaxMillisec - MinMillisec))
-                Dim x As Single = CSng(hpix * (t2 - MinMillisec) / (MaxMillisec - MinMillisec))
+                Dim x As Single = CSng(wpix * (t1 - MinMillisec) / (MaxMillisec - MinMillisec))
+                Dim y As Single = CSng(hpix * (t2 - MinMillisec) / (MaxMillisec - MinMillisec))
                 ' Inverted because image y grows downward.
-                x = hpix - x
+                y = hpix - y
 
                 '-- Detect mouse Click ---------------------------------------
                 If ClickX >= 0 Then
                     ' Distance in pixels. The strict < keeps the earlier index on ties.
-                    Dim distance As Double = Math.Sqrt((ClickX - xx) ^ 2 + (ClickY - x) ^ 2)
+                    Dim distance As Double = Math.Sqrt((ClickX - x) ^ 2 + (ClickY - y) ^ 2)
                     If distance < ClickDistance Then
                         ClickDistance = distance
                         ClickArrayIndex = i
@@ -263,7 +262,7 @@ Public Class GraphPoincare
                 End If
                 '-------------------------------------------------------------
 
-                g.FillEllipse(pointBrush1, xx - 4, x - 4, 8, 8)
+                g.FillEllipse(pointBrush1, x - 4, y - 4, 8, 8)
             End If
         Next
 
@@ -279,9 +278,9 @@ Public Class GraphPoincare
 
 
         If Mean1 > 0 And Mean2 > 0 Then
-            Dim xx As Single = CSng(wpix * (Mean1 - MinMillisec) / (MaxMillisec - MinMillisec))
-            Dim x As Single = CSng(hpix * (Mean2 - MinMillisec) / (MaxMillisec - MinMillisec))
-            x = hpix - x
+            Dim x As Single = CSng(wpix * (Mean1 - MinMillisec) / (MaxMillisec - MinMillisec))
+            Dim y As Single = CSng(hpix * (Mean2 - MinMillisec) / (MaxMillisec - MinMillisec))
+            y = hpix - y
 
             ' Scales SD lengths by the geometric mean of width and height, so non-square images
             ' still get one size. Doubling gives full axis lengths of 2·SD.
@@ -299,19 +298,19 @@ Public Class GraphPoincare
                 ' Turns the vertical SD2 axis onto the image diagonal where RR(i) = RR(i+1), which
                 ' is 45° for a square image.
                 Dim angle As Single = CSng(180 / Math.PI * Math.Atan2(wpix, hpix))
-                mx.RotateAt(angle, New PointF(xx, x))
+                mx.RotateAt(angle, New PointF(x, y))
                 g.Transform = mx
                 mx.Dispose()
 
-                Dim rect As New RectangleF(xx - aSD1 / 2, x - aSD2 / 2, aSD1, aSD2)
+                Dim rect As New RectangleF(x - aSD1 / 2, y - aSD2 / 2, aSD1, aSD2)
                 g.DrawEllipse(tracePen3, rect)
-                g.DrawLine(tracePen4, xx - aSD1 / 2, x, xx + aSD1 / 2, x)
-                g.DrawLine(tracePen5, xx, x - aSD2 / 2, xx, x + aSD2 / 2)
-                g.DrawString("SD1", textFont, textBrush4, xx - aSD1 / 2 + 3, x + 3)
+                g.DrawLine(tracePen4, x - aSD1 / 2, y, x + aSD1 / 2, y)
+                g.DrawLine(tracePen5, x, y - aSD2 / 2, x, y + aSD2 / 2)
+                g.DrawString("SD1", textFont, textBrush4, x - aSD1 / 2 + 3, y + 3)
                 g.RotateTransform(-90)
-                ' RotateTransform prepends, so this point lands at (xx + 3, x - aSD2 / 8) before
+                ' RotateTransform prepends, so this point lands at (x + 3, y - aSD2 / 8) before
                 ' the ellipse rotation, which puts SD2 along the long axis.
-                g.DrawString("SD2", textFont, textBrush5, -x + aSD2 / 8, xx + 3)
+                g.DrawString("SD2", textFont, textBrush5, -y + aSD2 / 8, x + 3)
                 g.ResetTransform()
             Catch
                 g.ResetTransform()

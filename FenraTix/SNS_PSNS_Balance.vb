@@ -168,7 +168,7 @@ Public Class SNS_PSNS_Balance
         '------------------------------------------------
         '   Font parameters
         '------------------------------------------------
-        Dim X1, Y1, X2, Y2 As Integer
+        Dim X1, Y2 As Integer
         Dim FontSize As Single
         Dim tmpText As String
         Dim tmpTextSizeW As Single
@@ -256,7 +256,7 @@ Public Class SNS_PSNS_Balance
         '------------------------------------------------
         '   Labels and Text
         '------------------------------------------------
-        Dim textFontMainLabel As New Font("Arial", FontSize * 1, FontStyle.Bold)
+        Dim textFontMainLabel As New Font("Arial", FontSize, FontStyle.Bold)
         Dim textFontSecondLabel As Font
         Dim textHeight As Single
 
