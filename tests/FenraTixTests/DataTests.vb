@@ -2,8 +2,7 @@ Imports FenraTix
 Imports FenraTix.Program
 
 ''' <summary>
-''' F10 to F13 and F16 to F18 through Form1: data file, RR file, image, print, user ID and data,
-''' annotations, help.
+''' Through Form1: data file, RR file, image, print, user ID and data, annotations, help.
 ''' </summary>
 Public Class DataTests
     Implements IDisposable
@@ -35,7 +34,7 @@ Public Class DataTests
     End Sub
 
     <Fact>
-    Public Sub F10_SaveLoadData_RoundTrip_MalformedFileRefused()
+    Public Sub SaveLoadData_RoundTrip_MalformedFileRefused()
         Dim file1 As String = Path.Combine(Dir, "rec.txt")
         Record(4000)
         Form.txt_UserID.Text = "ID-7"
@@ -77,7 +76,7 @@ Public Class DataTests
     End Sub
 
     <Fact>
-    Public Sub F11_SaveRRfile_IntervalsInMsOneALine()
+    Public Sub SaveRRfile_IntervalsInMsOneALine()
         Record(1700)
         Dim file1 As String = Path.Combine(Dir, "rr.txt")
         Form.SaveRRfile(file1)
@@ -85,7 +84,7 @@ Public Class DataTests
     End Sub
 
     <Fact>
-    Public Sub F12_SaveImage_WindowAsPng()
+    Public Sub SaveImage_WindowAsPng()
         Record(4000)
         EcgGraph.Update(Form.pbox_GraphEcg)
         Dim file1 As String = Path.Combine(Dir, "win.png")
@@ -110,7 +109,7 @@ Public Class DataTests
     End Function
 
     <Fact>
-    Public Sub F13_Print_PageShowsTheWindow_PaperKeptInIni()
+    Public Sub Print_PageShowsTheWindow_PaperKeptInIni()
         Record(4000)
         SelectedPaperSize = "A5 Landscape"
         Form.btn_Print.PerformClick()
@@ -135,7 +134,7 @@ Public Class DataTests
     End Sub
 
     <Fact>
-    Public Sub F16_ReadBarcode_EditUserData_LinesThatFitNoKeyword()
+    Public Sub ReadBarcode_EditUserData_LinesThatFitNoKeyword()
         Form.txt_UserID.Text = "old"
         ClickButton(Form.btn_ReadBarcode)
         Assert.Equal("", Form.txt_UserID.Text)
@@ -154,7 +153,7 @@ Public Class DataTests
     End Sub
 
     <Fact>
-    Public Sub F17_UserIDAndAnnotations_KeptInIniOnExit()
+    Public Sub UserIDAndAnnotations_KeptInIniOnExit()
         Form.txt_UserID.Text = "ID=9"
         Form.txt_UserText.Text = "a = 100%" & vbCrLf & "  b"
         Save_INI()
@@ -166,7 +165,7 @@ Public Class DataTests
     End Sub
 
     <Fact>
-    Public Sub F18_Help_NamesEachButton()
+    Public Sub Help_NamesEachButton()
         ' The help box is modal: a timer reads its text (Mono's msgbox_text) and closes it
         Dim shown As String = Nothing
         Dim timer1 As New Timer With {.Interval = 100, .Enabled = True}

@@ -2,7 +2,8 @@ Imports FenraTix
 Imports FenraTix.Program
 
 ''' <summary>
-''' F6 to F9 through Form1, and the Data_Array edits beneath them.
+''' ECG options, browsing, editing, sound and alarms through Form1, and the Data_Array edits
+''' beneath them.
 ''' </summary>
 Public Class EditTests
     Implements IDisposable
@@ -40,7 +41,7 @@ Public Class EditTests
     End Sub
 
     <Fact>
-    Public Sub F6_EcgSpeedMovingPaperDarkColorsTrigger()
+    Public Sub EcgSpeedMovingPaperDarkColorsTrigger()
         Dim speeds As New List(Of Integer)
         For i As Integer = 1 To 4
             ClickButton(Form.btn_EcgSpeed)
@@ -71,7 +72,7 @@ Public Class EditTests
     End Sub
 
     <Fact>
-    Public Sub F7_DragScrollsBothGraphs_InertiaGoesOnAfterRelease()
+    Public Sub DragScrollsBothGraphs_InertiaGoesOnAfterRelease()
         Record(30000)
         Dim p As PictureBox = Form.pbox_GraphEcg
         Mouse(p, "OnMouseDown", 100)
@@ -101,7 +102,7 @@ Public Class EditTests
     End Sub
 
     <Fact>
-    Public Sub F8_ClickSelectsBeat_ClickInBoxDeletesIt_ContextMenuCuts()
+    Public Sub ClickSelectsBeat_ClickInBoxDeletesIt_ContextMenuCuts()
         Record(20000)
         Dim p As PictureBox = Form.pbox_GraphEcg
         Dim x As Integer = p.Image.Width \ 2
@@ -176,7 +177,7 @@ Public Class EditTests
     End Function
 
     <Fact>
-    Public Sub F9_SoundVolume_AlarmsOutsideBpmScale()
+    Public Sub SoundVolume_AlarmsOutsideBpmScale()
         Sounds.SoundVolume = 5
         Form.btn_Sound.PerformClick()
         Assert.Equal(0, Sounds.SoundVolume)

@@ -3,8 +3,9 @@ Imports FenraTix.OpenCloseApps
 Imports FenraTix.Program
 
 ''' <summary>
-''' F1 to F5 through Form1 (its default instance, as the program uses it) and the module; beat
-''' detection edges, Data_Array growth and MillisecToString.
+''' Start and close, acquisition, input and output helpers, slots and the BPM graph through Form1
+''' (its default instance, as the program uses it) and the module; beat detection edges,
+''' Data_Array growth and MillisecToString.
 ''' </summary>
 Public Class FenraTixStartTests
     Implements IDisposable
@@ -47,7 +48,7 @@ Public Class FenraTixStartTests
     End Sub
 
     <Fact>
-    Public Sub F1_StartsVisibleWithSavedSettings_PanelsFold_CloseSaves()
+    Public Sub StartsVisibleWithSavedSettings_PanelsFold_CloseSaves()
         Dim f As Form1 = ShowForm()
         Assert.True(f.Visible)
         Assert.Equal(1.0, f.Opacity)
@@ -71,7 +72,7 @@ Public Class FenraTixStartTests
     End Sub
 
     <Fact>
-    Public Sub F2_Run_BeatsOnTheInputSlotGiveRRIntervals()
+    Public Sub Run_BeatsOnTheInputSlotGiveRRIntervals()
         Dim f As Form1 = ShowForm()
         f.btn_Run.PerformClick()
         Assert.True(Running)
@@ -118,7 +119,7 @@ Public Class FenraTixStartTests
     End Function
 
     <Fact>
-    Public Sub F3_InAndOutChoicesStartAndStopTheirHelper()
+    Public Sub InAndOutChoicesStartAndStopTheirHelper()
         Dim exe As String = Path.GetFullPath(New Uri(GetType(FenraTixStartTests).Assembly.CodeBase).LocalPath &
                                              "/../../../../../../stubs/PribevelHelper/bin/Release/net48/PribevelHelper.exe")
         WriteIni("ArduHAL=" & exe, "ArduHAL_Args=ArduHAL 702", "PribevelHAL=" & exe, "PribevelHAL_Args=HAL 702",
@@ -146,7 +147,7 @@ Public Class FenraTixStartTests
     End Sub
 
     <Fact>
-    Public Sub F4_EachBeatRaisesTheOutputSlotForPulseMillisec_MinusOneSendsNone()
+    Public Sub EachBeatRaisesTheOutputSlotForPulseMillisec_MinusOneSendsNone()
         Dim f As Form1 = ShowForm()
         f.btn_Run.PerformClick()
         Pribevel.Slots.WriteSlot(SlotOut, 0)
@@ -180,7 +181,7 @@ Public Class FenraTixStartTests
     End Function
 
     <Fact>
-    Public Sub F5_BpmGraph_ScaleBoxesBothWays_Smoothing()
+    Public Sub BpmGraph_ScaleBoxesBothWays_Smoothing()
         Dim f As Form1 = ShowForm()
         f.txt_MinBpmScale.Text = "50"
         f.txt_MaxBpmScale.Text = "80"

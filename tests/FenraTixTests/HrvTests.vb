@@ -3,7 +3,7 @@ Imports FenraTix.Program
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' F14 HRV window, F15 frequency domain, and the spectral analysis of ArrayRR behind them.
+''' The HRV window, the frequency domain window, and the spectral analysis of ArrayRR behind them.
 ''' </summary>
 Public Class HrvTests
 
@@ -57,7 +57,7 @@ Public Class HrvTests
     End Sub
 
     <Fact>
-    Public Sub F14_HrvWindow_ShowsPoincareAndBalance()
+    Public Sub HrvWindow_ShowsPoincareAndBalance()
         FillRR(300, 30, 20)
         Using f As New FenraTix.Form2
             f.Show()
@@ -109,7 +109,7 @@ Public Class HrvTests
     End Sub
 
     <Fact>
-    Public Sub F15_FrequencyDomainWindow_ShowsSpectrumAndValues()
+    Public Sub FrequencyDomainWindow_ShowsSpectrumAndValues()
         FillRR(300, 30, 20)
         Using f As New FenraTix.Form3
             f.Show()

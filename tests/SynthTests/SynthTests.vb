@@ -4,7 +4,7 @@ Imports WELROFEN.Wave
 Imports SynthExample
 
 ''' <summary>
-''' The jobs, played through the Synthesizer as the example builds it (eight ExampleVoices and an
+''' Notes, waveforms, echo, parameters, presets and controllers, played through the Synthesizer as the example builds it (eight ExampleVoices and an
 ''' Echo) into the sound output stand-in's .wav, which is read back with WaveReader.
 ''' </summary>
 Public Class SynthTests
