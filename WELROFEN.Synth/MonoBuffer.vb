@@ -24,7 +24,7 @@ Public Class MonoBuffer
         Array.Clear(Me.buffer, 0, Me.buffer.Length)
     End Sub
 
-    Public Function [GetBuffer]() As Single()
+    Public Function GetBuffer() As Single()
         Return Me.buffer
     End Function
 

@@ -35,7 +35,7 @@ Public Class StereoBuffer
         Next i
     End Sub
 
-    Public Function [GetBuffer]() As Single(,)
+    Public Function GetBuffer() As Single(,)
         Return Me.buffer
     End Function
 
